@@ -1,0 +1,131 @@
+<Global.Microsoft.VisualStudio.Tools.Applications.Runtime.StartupObjectAttribute(0), _
+ Global.System.Security.Permissions.PermissionSetAttribute(Global.System.Security.Permissions.SecurityAction.Demand, Name:="FullTrust")> _
+Partial Class ThisAddIn
+
+    #Region "VSTO-designer-generated-code (do not modify)"
+
+    <System.Diagnostics.DebuggerNonUserCode(), _
+     System.ComponentModel.EditorBrowsable(System.ComponentModel.EditorBrowsableState.Never)> _
+    Public Sub New(ByVal factory As Global.Microsoft.Office.Tools.Outlook.Factory, ByVal serviceProvider As System.IServiceProvider)
+        MyBase.New(factory, serviceProvider, "AddIn", "ThisAddIn")
+        Globals.Factory = factory
+    End Sub
+
+    <System.Diagnostics.DebuggerNonUserCode(), _
+     System.CodeDom.Compiler.GeneratedCodeAttribute("Microsoft.VisualStudio.Tools.Office.ProgrammingModel.dll", "12.0.0.0"), _
+     System.ComponentModel.EditorBrowsable(System.ComponentModel.EditorBrowsableState.Never)> _
+    Protected Overrides Sub Initialize()
+        MyBase.Initialize()
+
+        Me.Application = Me.GetHostItem(Of Global.Microsoft.Office.Interop.Outlook.Application)(GetType(Global.Microsoft.Office.Interop.Outlook.Application), "Application")
+        Globals.ThisAddIn = Me
+
+        Global.System.Windows.Forms.Application.EnableVisualStyles()
+        Me.InitializeCachedData()
+        Me.InitializeControls()
+        Me.InitializeComponents()
+        Me.InitializeData()
+    End Sub
+
+    <System.Diagnostics.DebuggerNonUserCode(), _
+     System.CodeDom.Compiler.GeneratedCodeAttribute("Microsoft.VisualStudio.Tools.Office.ProgrammingModel.dll", "12.0.0.0"), _
+     System.ComponentModel.EditorBrowsable(System.ComponentModel.EditorBrowsableState.Never)> _
+    Protected Overrides Sub FinishInitialization()
+        Me.OnStartup()
+    End Sub
+
+    <System.Diagnostics.DebuggerNonUserCode(), _
+     System.CodeDom.Compiler.GeneratedCodeAttribute("Microsoft.VisualStudio.Tools.Office.ProgrammingModel.dll", "12.0.0.0"), _
+     System.ComponentModel.EditorBrowsable(System.ComponentModel.EditorBrowsableState.Never)> _
+    Protected Overrides Sub InitializeDataBindings()
+        Me.BeginInitialization()
+        Me.BindToData()
+        Me.EndInitialization()
+    End Sub
+
+    <System.Diagnostics.DebuggerNonUserCode(), _
+     System.CodeDom.Compiler.GeneratedCodeAttribute("Microsoft.VisualStudio.Tools.Office.ProgrammingModel.dll", "12.0.0.0"), _
+     System.ComponentModel.EditorBrowsable(System.ComponentModel.EditorBrowsableState.Never)> _
+    Private Sub InitializeCachedData()
+        If (Not (Me.DataHost) Is Nothing) _
+                    AndAlso Me.DataHost.IsCacheInitialized Then
+            Me.DataHost.FillCachedData(Me)
+        End If
+    End Sub
+
+    <System.Diagnostics.DebuggerNonUserCode(), _
+     System.CodeDom.Compiler.GeneratedCodeAttribute("Microsoft.VisualStudio.Tools.Office.ProgrammingModel.dll", "12.0.0.0"), _
+     System.ComponentModel.EditorBrowsable(System.ComponentModel.EditorBrowsableState.Never)> _
+    Private Sub InitializeData()
+    End Sub
+
+    <System.Diagnostics.DebuggerNonUserCode(), _
+     System.CodeDom.Compiler.GeneratedCodeAttribute("Microsoft.VisualStudio.Tools.Office.ProgrammingModel.dll", "12.0.0.0"), _
+     System.ComponentModel.EditorBrowsable(System.ComponentModel.EditorBrowsableState.Never)> _
+    Private Sub BindToData()
+    End Sub
+
+    <System.Diagnostics.DebuggerNonUserCode(), _
+     System.ComponentModel.EditorBrowsable(System.ComponentModel.EditorBrowsableState.Advanced)> _
+    Private Sub StartCaching(ByVal MemberName As String)
+        Me.DataHost.StartCaching(Me, MemberName)
+    End Sub
+
+    <System.Diagnostics.DebuggerNonUserCode(), _
+     System.ComponentModel.EditorBrowsable(System.ComponentModel.EditorBrowsableState.Advanced)> _
+    Private Sub StopCaching(ByVal MemberName As String)
+        Me.DataHost.StopCaching(Me, MemberName)
+    End Sub
+
+    <System.Diagnostics.DebuggerNonUserCode(), _
+     System.ComponentModel.EditorBrowsable(System.ComponentModel.EditorBrowsableState.Advanced)> _
+    Private Function IsCached(ByVal MemberName As String) As Boolean
+        Return Me.DataHost.IsCached(Me, MemberName)
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode(), _
+     System.CodeDom.Compiler.GeneratedCodeAttribute("Microsoft.VisualStudio.Tools.Office.ProgrammingModel.dll", "12.0.0.0"), _
+     System.ComponentModel.EditorBrowsable(System.ComponentModel.EditorBrowsableState.Never)> _
+    Private Sub BeginInitialization()
+        CType(Me, Global.Microsoft.Office.Tools.AddInBase).BeginInit()
+        Me.CustomTaskPanes.BeginInit()
+    End Sub
+
+    <System.Diagnostics.DebuggerNonUserCode(), _
+     System.CodeDom.Compiler.GeneratedCodeAttribute("Microsoft.VisualStudio.Tools.Office.ProgrammingModel.dll", "12.0.0.0"), _
+     System.ComponentModel.EditorBrowsable(System.ComponentModel.EditorBrowsableState.Never)> _
+    Private Sub EndInitialization()
+        Me.CustomTaskPanes.EndInit()
+        CType(Me, Global.Microsoft.Office.Tools.AddInBase).EndInit()
+    End Sub
+
+    <System.Diagnostics.DebuggerNonUserCode(), _
+     System.CodeDom.Compiler.GeneratedCodeAttribute("Microsoft.VisualStudio.Tools.Office.ProgrammingModel.dll", "12.0.0.0"), _
+     System.ComponentModel.EditorBrowsable(System.ComponentModel.EditorBrowsableState.Never)> _
+    Private Sub InitializeControls()
+        Me.CustomTaskPanes = Globals.Factory.CreateCustomTaskPaneCollection(Nothing, Nothing, "CustomTaskPanes", "CustomTaskPanes", Me)
+    End Sub
+
+    <System.Diagnostics.DebuggerNonUserCode(), _
+     System.CodeDom.Compiler.GeneratedCodeAttribute("Microsoft.VisualStudio.Tools.Office.ProgrammingModel.dll", "12.0.0.0"), _
+     System.ComponentModel.EditorBrowsable(System.ComponentModel.EditorBrowsableState.Never)> _
+    Private Sub InitializeComponents()
+    End Sub
+
+    <System.Diagnostics.DebuggerNonUserCode(), _
+     System.ComponentModel.EditorBrowsable(System.ComponentModel.EditorBrowsableState.Advanced)> _
+    Private Function NeedsFill(ByVal MemberName As String) As Boolean
+        Return Me.DataHost.NeedsFill(Me, MemberName)
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode(), _
+     System.CodeDom.Compiler.GeneratedCodeAttribute("Microsoft.VisualStudio.Tools.Office.ProgrammingModel.dll", "12.0.0.0"), _
+     System.ComponentModel.EditorBrowsable(System.ComponentModel.EditorBrowsableState.Never)> _
+    Protected Overrides Sub OnShutdown()
+        Me.CustomTaskPanes.Dispose()
+        MyBase.OnShutdown()
+    End Sub
+
+    #End Region
+    
+End Class
