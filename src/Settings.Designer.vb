@@ -1,3 +1,4 @@
+Namespace My
 <Global.System.Runtime.CompilerServices.CompilerGeneratedAttribute(),  _
  Global.System.CodeDom.Compiler.GeneratedCodeAttribute("Microsoft.VisualStudio.Editors.SettingsDesigner.SettingsSingleFileGenerator", "14.0.0.0"),  _
  Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)>  _
@@ -1022,6 +1023,7 @@ Partial Friend NotInheritable Class MySettings
         End Set
     End Property
 End Class
+End Namespace
 
 Namespace My
     
@@ -1031,9 +1033,9 @@ Namespace My
     Friend Module MySettingsProperty
         
         <Global.System.ComponentModel.Design.HelpKeywordAttribute("My.Settings")>  _
-        Friend ReadOnly Property Settings() As Global.Folders_V1.MySettings
+        Friend ReadOnly Property Settings() As Global.Folders_V1.My.MySettings
             Get
-                Return Global.Folders_V1.MySettings.Default
+                Return Global.Folders_V1.My.MySettings.Default
             End Get
         End Property
     End Module

@@ -7,7 +7,7 @@ Public NotInheritable Class ThisAddIn
     Friend WithEvents CustomTaskPanes As Microsoft.Office.Tools.CustomTaskPaneCollection
     Friend WithEvents Application As Microsoft.Office.Interop.Outlook.Application
 
-    Dim MyRibbon As New Ribbon
+    Friend MyRibbon As New Ribbon
     Dim FormOpen As Boolean = False
     Dim WithEvents CurrentExplorer As Explorer = Nothing
     Dim WithEvents Inspectors As Microsoft.Office.Interop.Outlook.Inspectors
