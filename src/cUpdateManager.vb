@@ -103,6 +103,7 @@ Public Shared Event UpdateCheckFinished(ByVal result As UpdateCheckResult)
         Catch ex As Exception
             cDebug.Debug("cUpdateManager.CheckForUpdates: Err = " & Err.Description)
             RaiseEvent UpdateCheckFinished(UpdateCheckResult.UpdateError)
+            Exit Sub
         Finally
             If sr IsNot Nothing Then sr.Close()
         End Try

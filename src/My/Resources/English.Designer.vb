@@ -1237,9 +1237,9 @@ Namespace My.Resources
             End Get
         End Property
 
-        Friend Shared ReadOnly Property Ribbon_UpdatelCheckForUpdate() As String
+        Friend Shared ReadOnly Property Ribbon_UpdateCheckForUpdate() As String
             Get
-                Return ResourceManager.GetString("Ribbon_UpdatelCheckForUpdate", resourceCulture)
+                Return ResourceManager.GetString("Ribbon_UpdateCheckForUpdate", resourceCulture)
             End Get
         End Property
 
