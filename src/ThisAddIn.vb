@@ -85,6 +85,41 @@ Public NotInheritable Class ThisAddIn
         cLicenseManager.CheckLicenseOnStartup(MyRibbon)
     End Sub
 
+    ''' <summary>
+    ''' Joins the add-in's parts once Outlook has had TimeDelayAtStartInSeconds to finish its own
+    ''' start: the handlers get the add-in, the ribbon follows the store and folder-list events, the
+    ''' explorer and inspector events are handled, and the folder list is loaded.
+    ''' </summary>
+    Private Sub StartupBackGroundWorker_DoWork() Handles StartupBackGroundWorker.DoWork
+        Threading.Thread.Sleep(My.MySettings.Default.TimeDelayAtStartInSeconds * 1000)
+        My.MySettings.Default.NumberOfTimesStarted += 1
+        My.MySettings.Default.Save()
+        cSelectionChangeHandler.Addin = Me
+        cConversationPredictionManager.Addin = Me
+        cSQLiteKeywordsPredictionManager.Addin = Me
+        AddHandler cStoreHandler.StoreListChange, AddressOf RibbonUpdate
+        AddHandler cFolderHandler.FolderListChange, AddressOf RibbonUpdate
+        cFolderHandler.Initialize(Me)
+        If My.MySettings.Default.SettingOptionRefreshMinutes Then cFolderHandler.StartTimerForRefreshFolders()
+        Inspectors = Application.Inspectors
+        CurrentExplorer = Application.ActiveExplorer
+        AddHandler CurrentExplorer.SelectionChange, AddressOf cSelectionChangeHandler.Selection_Changed
+        AddHandler CurrentExplorer.FolderSwitch, AddressOf cSelectionChangeHandler.Folder_Switch
+        TimerForFirstItemSelected = New Timers.Timer(TimerForFirstItemSelected_Intervall)
+        AddHandler TimerForFirstItemSelected.Elapsed, AddressOf ElapsedTimerForFirstItemSelected
+        TimerForFirstItemSelected.Start()
+    End Sub
+
+    ''' <summary>
+    ''' A mail opened in its own window is tracked, and the inspection timer follows the active window.
+    ''' </summary>
+    Private Sub Inspectors_NewInspector(ByVal Inspector As Inspector) Handles Inspectors.NewInspector
+        Dim mail = TryCast(Inspector.CurrentItem, Microsoft.Office.Interop.Outlook.MailItem)
+        If mail Is Nothing Then Exit Sub
+        mailitems_in_inspectors.Add(mail)
+        inspection_timer.Start()
+    End Sub
+
     Private Sub ThisAddIn_Shutdown() Handles Me.Shutdown
         ' Releases the hook set in Startup.
         AppShortcutsV2.ReleaseHook()
@@ -101,7 +136,7 @@ Public NotInheritable Class ThisAddIn
     ''' Counts selected items whose Class is in validOutlookObjects and passes the count to the
     ''' ribbon. An exception stops the count at the items seen so far.
     ''' </summary>
-    Private Sub CurrentExplorer_SelectionChange()
+    Private Sub CurrentExplorer_SelectionChange() Handles CurrentExplorer.SelectionChange
 
         cDebug.Debug("CurrentExplorer_SelectionChange.Start")
         Dim NumberOfMailsinSelection As Integer = 0
@@ -239,7 +274,7 @@ Public NotInheritable Class ThisAddIn
             ' A folder shortcut only fires the ribbon button for the current window type, and only
             ' when that button has a folder assigned.
             If currentwindow = ActiveWindow.ExporerMail And Not MyRibbon.ExplorerFolder1 Is Nothing Then
-                OnRibbonButtonClicked(Ribbon.RibbonButtonClicked.ExplorerFolder1)
+                OnRibbonButtonClicked(Ribbon.RibbonButtonClicked.Folder1)
             ElseIf currentwindow = ActiveWindow.InspectorRead And Not MyRibbon.ReadMessageFolder1 Is Nothing Then
                 OnRibbonButtonClicked(Ribbon.RibbonButtonClicked.ReadMessageFolder1)
             ElseIf currentwindow = ActiveWindow.InspectorWrite And Not MyRibbon.WriteMessageFolder1 Is Nothing Then
@@ -251,7 +286,7 @@ Public NotInheritable Class ThisAddIn
             If MyRibbon.FolderSuggestionRunning Then Exit Sub
             Dim currentwindow = activeWindowInfo()
             If currentwindow = ActiveWindow.ExporerMail And Not MyRibbon.ExplorerFolder2 Is Nothing Then
-                OnRibbonButtonClicked(Ribbon.RibbonButtonClicked.ExplorerFolder2)
+                OnRibbonButtonClicked(Ribbon.RibbonButtonClicked.Folder2)
             ElseIf currentwindow = ActiveWindow.InspectorRead And Not MyRibbon.ReadMessageFolder2 Is Nothing Then
                 OnRibbonButtonClicked(Ribbon.RibbonButtonClicked.ReadMessageFolder2)
             ElseIf currentwindow = ActiveWindow.InspectorWrite And Not MyRibbon.WriteMessageFolder2 Is Nothing Then
@@ -263,7 +298,7 @@ Public NotInheritable Class ThisAddIn
             If MyRibbon.FolderSuggestionRunning Then Exit Sub
             Dim currentwindow = activeWindowInfo()
             If currentwindow = ActiveWindow.ExporerMail And Not MyRibbon.ExplorerFolder3 Is Nothing Then
-                OnRibbonButtonClicked(Ribbon.RibbonButtonClicked.ExplorerFolder3)
+                OnRibbonButtonClicked(Ribbon.RibbonButtonClicked.Folder3)
             ElseIf currentwindow = ActiveWindow.ExporerMailInline And Not MyRibbon.WriteMessageInlineFolder3 Is Nothing Then
                 OnRibbonButtonClicked(Ribbon.RibbonButtonClicked.WriteMessageInlineFolder3)
             ElseIf currentwindow = ActiveWindow.InspectorRead And Not MyRibbon.ReadMessageFolder3 Is Nothing Then
@@ -289,35 +324,35 @@ Public NotInheritable Class ThisAddIn
     Private Sub OnRibbonButtonClicked(i As Integer)
 
         Select Case i
-            Case Ribbon.RibbonButtonClicked.ButtonGo
+            Case Ribbon.RibbonButtonClicked.FolderSwitch
                 OpenCFolder(OpenChooseForm())
-            Case Ribbon.RibbonButtonClicked.ButtonMove
+            Case Ribbon.RibbonButtonClicked.ElementMove
                 OpenMoveForm()
-            Case Ribbon.RibbonButtonClicked.ExplorerFolder1
+            Case Ribbon.RibbonButtonClicked.Folder1
                 OpenMoveForm(MyRibbon.ExplorerFolder1, True)
-            Case Ribbon.RibbonButtonClicked.ExplorerFolder2
+            Case Ribbon.RibbonButtonClicked.Folder2
                 OpenMoveForm(MyRibbon.ExplorerFolder2, True)
-            Case Ribbon.RibbonButtonClicked.ExplorerFolder3
+            Case Ribbon.RibbonButtonClicked.Folder3
                 OpenMoveForm(MyRibbon.ExplorerFolder3, True)
-            Case Ribbon.RibbonButtonClicked.ButtonSettings
+            Case Ribbon.RibbonButtonClicked.OrganizeFolders
                 OpenChooseForm(-1)
-            Case Ribbon.RibbonButtonClicked.ButtonRefresh
+            Case Ribbon.RibbonButtonClicked.RefreshFolders
                 cFolderHandler.UpdateFolderListInBackground(True, False)
-            Case Ribbon.RibbonButtonClicked.ButtonLastAction
+            Case Ribbon.RibbonButtonClicked.Undo
                 undoLastAction()
-            Case Ribbon.RibbonButtonClicked.ButtonSetup
+            Case Ribbon.RibbonButtonClicked.Options
                 OpenOptionsForm()
-            Case Ribbon.RibbonButtonClicked.ButtonStore
+            Case Ribbon.RibbonButtonClicked.Stores
                 OpenStoreForm()
-            Case Ribbon.RibbonButtonClicked.ButtonLog
+            Case Ribbon.RibbonButtonClicked.Log
                 OpenLogForm()
-            Case Ribbon.RibbonButtonClicked.ButtonLicense
+            Case Ribbon.RibbonButtonClicked.License
                 OpenLicenseForm()
-            Case Ribbon.RibbonButtonClicked.ButtonUpdate
+            Case Ribbon.RibbonButtonClicked.Update
                 CheckForUpdates()
-            Case Ribbon.RibbonButtonClicked.ButtonAbout
+            Case Ribbon.RibbonButtonClicked.About
                 OpenAboutForm()
-            Case Ribbon.RibbonButtonClicked.ResetMoveAfterSending
+            Case Ribbon.RibbonButtonClicked.MoveAfterSending
                 MoveAfterSending_Clicked()
             Case Ribbon.RibbonButtonClicked.WriteMessageFolder1
                 MoveAfterSending_Clicked(MyRibbon.WriteMessageFolder1)
@@ -331,7 +366,7 @@ Public NotInheritable Class ThisAddIn
                 MoveAfterSending_Clicked(MyRibbon.WriteMessageInlineFolder2)
             Case Ribbon.RibbonButtonClicked.WriteMessageInlineFolder3
                 MoveAfterSending_Clicked(MyRibbon.WriteMessageInlineFolder3)
-            Case Ribbon.RibbonButtonClicked.ButtonReadMessageMove
+            Case Ribbon.RibbonButtonClicked.ReadMessageMove
                 ReadMessageMove()
             Case Ribbon.RibbonButtonClicked.ReadMessageFolder1
                 ReadMessageMove(, MyRibbon.ReadMessageFolder1)
@@ -990,3 +1025,14 @@ Public NotInheritable Class ThisAddIn
 
 
 End Class
+
+''' <summary>
+''' The kind of window that has the focus, as activeWindowInfo finds it.
+''' </summary>
+Friend Enum ActiveWindow
+    Unknown
+    ExporerMail
+    ExporerMailInline
+    InspectorRead
+    InspectorWrite
+End Enum

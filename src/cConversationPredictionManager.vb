@@ -1,6 +1,7 @@
 Imports Microsoft.Office.Interop
 
 Partial Public Class cConversationPredictionManager
+    Private Shared parentAddin As ThisAddIn
     ''' <summary>
     ''' Selection_waiting and ResultFor_waiting hold a request that arrives while the worker is
     ''' busy. The completed handler swaps them in after a cancelled run.

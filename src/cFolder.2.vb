@@ -184,6 +184,8 @@ End Class
 ''' <remarks></remarks>
 Partial Public Class cOfficeVersion
 
+    Private ParentAddin As ThisAddIn
+
     Public Sub New(ByVal addin As ThisAddIn)
         ParentAddin = addin
     End Sub

@@ -4,6 +4,7 @@
 ''' <remarks></remarks>
 Public Class cSQLiteKeywordsPredictionManager
 
+    Private Shared parentAddin As ThisAddIn
     Public Shared WithEvents GetKeywordsPredictionThread As New System.ComponentModel.BackgroundWorker
     Public Shared Selection As List(Of Object)
     Public Shared Selection_waiting As List(Of Object)
