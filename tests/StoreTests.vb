@@ -1,30 +1,12 @@
 Imports Folders_V1
-Imports Microsoft.VisualStudio.Tools.Applications.Runtime
 
 ' Issue 5: the stores, the folder scan over them, and the suggestions by conversation.
+<Collection("AddIn")>
 Public Class StoreTests
     Implements IDisposable
 
-    Private Class HostServices
-        Implements IServiceProvider
-        Public App As Outlook.Application
-        Public Function GetService(serviceType As Type) As Object Implements IServiceProvider.GetService
-            Return If(serviceType Is GetType(Outlook.Application), App, Nothing)
-        End Function
-    End Class
-
-    ' One add-in for the run, as Initialize sets Globals.ThisAddIn once; then the handlers get it
-    ' as the start-up does.
-    Private Shared ReadOnly AddIn As ThisAddIn = StartAddIn()
-
-    Private Shared Function StartAddIn() As ThisAddIn
-        Dim a As New ThisAddIn(New Microsoft.Office.Tools.Outlook.StandInFactory, New HostServices With {.App = HostStandIn.Mailbox.Load("sample-mailbox.xml")})
-        DirectCast(a, IEntryPoint).Initialize()
-        cSelectionChangeHandler.Addin = a
-        cConversationPredictionManager.Addin = a
-        cFolderHandler.Initialize(a)
-        Return a
-    End Function
+    ' The add-in as the host started it.
+    Private Shared ReadOnly AddIn As ThisAddIn = AddInSession.AddIn
 
     Private Shared ReadOnly Settings As Folders_V1.My.MySettings = Folders_V1.My.MySettings.Default
 

@@ -1,0 +1,97 @@
+Imports Folders_V1
+Imports HostStandIn.Host
+
+' The add-in started once for the whole run, as the stand-in Outlook starts it (Globals.ThisAddIn can be
+' set only once in a process), with the sample mailbox and its explorer window. Tests that use it are in
+' the collection "AddIn" and run one after another.
+<CollectionDefinition("AddIn", DisableParallelization:=True)>
+Public Class AddInCollection
+End Class
+
+Friend NotInheritable Class AddInSession
+    Private Shared mHost As AddInHost
+    Private Shared mExplorer As ExplorerForm
+
+    Friend Shared ReadOnly Property Settings As Folders_V1.My.MySettings
+        Get
+            Return Folders_V1.My.MySettings.Default
+        End Get
+    End Property
+
+    ''' <summary>The host with the add-in started and its folder list loaded.</summary>
+    Public Shared ReadOnly Property Host As AddInHost
+        Get
+            If mHost Is Nothing Then
+                mHost = New AddInHost(HostStandIn.Mailbox.Load("sample-mailbox.xml"))
+                mHost.Start()
+                mExplorer = New ExplorerForm(mHost)
+                WaitFor(Function() cFolderHandler.FolderListAvailable AndAlso Not cFolderHandler.FolderRefreshRunning, 60)
+            End If
+            Return mHost
+        End Get
+    End Property
+
+    Public Shared ReadOnly Property App As Outlook.Application
+        Get
+            Return Host.Application
+        End Get
+    End Property
+
+    Public Shared ReadOnly Property Explorer As ExplorerForm
+        Get
+            If Host Is Nothing Then Return Nothing
+            Return mExplorer
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property AddIn As ThisAddIn
+        Get
+            Return CType(Host.AddIn, ThisAddIn)
+        End Get
+    End Property
+
+    ''' <summary>The folder at this path below the store's root, e.g. Folder("0001", "Inbox", "Projects").</summary>
+    Public Shared Function Folder(ByVal storeID As String, ParamArray path As String()) As Outlook.Folder
+        Dim f As Outlook.MAPIFolder = Nothing
+        For Each s As Outlook.Store In App.Session.Stores
+            If s.StoreID = storeID Then f = s.GetRootFolder()
+        Next
+        For Each name In path
+            f = f.Folders(name)
+        Next
+        Return CType(f, Outlook.Folder)
+    End Function
+
+    ''' <summary>Waits, keeping the windows' messages flowing, until the condition holds.</summary>
+    Public Shared Sub WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal seconds As Integer = 20)
+        Dim until = DateTime.Now.AddSeconds(seconds)
+        While Not condition()
+            If DateTime.Now > until Then Throw New TimeoutException("The add-in did not get there in " & seconds & " s.")
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+        End While
+    End Sub
+
+    ''' <summary>Once a form of this type is open (a modal one included), runs the answer on it, as the user
+    ''' would; the timer ticks inside the modal dialog's message loop.</summary>
+    Public Shared Sub AnswerDialog(Of T As Form)(ByVal answer As Action(Of T))
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms
+                                       If TypeOf f Is T AndAlso f.Visible Then
+                                           timer.Stop()
+                                           timer.Dispose()
+                                           answer(CType(f, T))
+                                           Exit For
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+    End Sub
+
+    ''' <summary>Clicks the ribbon control with this tag as a user does, after the ribbon has asked its callbacks again.</summary>
+    Public Shared Function Click(ByVal ribbon As RibbonBar, ByVal tag As String) As Boolean
+        ribbon.Reload()
+        Return ribbon.ClickControl(tag)
+    End Function
+End Class
