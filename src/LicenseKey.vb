@@ -2,14 +2,14 @@ Imports System.Security.Cryptography
 Imports System.Text
 
 ''' <summary>
-''' Reads a licence key of the form PPPP-SSSSSSSS-CCCCCCCC, written in hexadecimal digits: the
-''' product ID, the serial number and a check value over both. Case, dashes and spaces do not
-''' matter. Setting KeyCode decodes the key; ProductID and SerialNo stay 0 unless the check value
-''' fits. This class only reads keys.
+''' Reads a licence key of the form product-serial-signature: the product ID and the serial number
+''' in decimal digits, then the maker's RSA signature (SHA-256, Base64) over "product-serial".
+''' Only the maker's private key can sign, so this class can check a key but not make one.
+''' Setting KeyCode decodes the key; ProductID and SerialNo stay 0 unless the signature fits.
 ''' </summary>
 Public Class LicenseKey
 
-    Private Const mCheckPrefix As String = "Folders_V1 licence "
+    Private Const mPublicKey As String = "<RSAKeyValue><Modulus>0wWlII97tRstrIpT7YSvf8e2FH7e3PqKdv3Hs6UFFqtqHjeEeUONA+Tfr2OjZZE+1uq0V7+ydBTADqInzOm0zKIF+cVOGQRmsNqyQZDtkbh8eqUN1emDQoALi/3x1CEqOSl+Ov6zSctkoEAsniMAfJFv/8ijswoAd4h6V55VNyk=</Modulus><Exponent>AQAB</Exponent></RSAKeyValue>"
     Private mKeyCode As String = ""
     Private mProductID As Integer = 0
     Private mSerialNo As Integer = 0
@@ -47,43 +47,34 @@ Public Class LicenseKey
     End Property
 
     ''' <summary>
-    ''' 20 hex digits: 4 for the product, 8 for the serial number (at most 7FFFFFFF) and 8 for the
-    ''' first 4 bytes of SHA1 over the prefix and both numbers. A product or serial of 0 is not
-    ''' valid.
+    ''' A product or serial of 0, a part that is not a number, or a signature that does not fit
+    ''' leaves the key not valid.
     ''' </summary>
     Private Sub Decode()
         mProductID = 0
         mSerialNo = 0
-        Dim digits As String = mKeyCode.Replace("-", "").Replace(" ", "").ToUpperInvariant()
-        If digits.Length <> 20 Then
-            cDebug.Debug("LicenseKey.Decode: wrong length")
-            Return
-        End If
-        For Each c As Char In digits
-            If "0123456789ABCDEF".IndexOf(c) < 0 Then
-                cDebug.Debug("LicenseKey.Decode: not a hex digit")
-                Return
-            End If
-        Next
-
-        Dim product As Integer = Convert.ToInt32(digits.Substring(0, 4), 16)
-        Dim serial As Long = Convert.ToInt64(digits.Substring(4, 8), 16)
-        If product = 0 Or serial = 0 Or serial > Integer.MaxValue Then
-            cDebug.Debug("LicenseKey.Decode: product or serial out of range")
+        Dim parts() As String = mKeyCode.Replace(" ", "").Split(New Char() {"-"c}, 3)
+        Dim product, serial As Integer
+        If parts.Length <> 3 OrElse Not Integer.TryParse(parts(0), product) OrElse Not Integer.TryParse(parts(1), serial) OrElse product <= 0 OrElse serial <= 0 Then
+            cDebug.Debug("LicenseKey.Decode: not a key")
             Return
         End If
 
-        Dim sha1 As New SHA1CryptoServiceProvider
-        Dim hash() As Byte = sha1.ComputeHash(Encoding.UTF8.GetBytes(mCheckPrefix & product & " " & serial))
-        For i As Integer = 0 To 3
-            If Convert.ToByte(digits.Substring(12 + i * 2, 2), 16) <> hash(i) Then
-                cDebug.Debug("LicenseKey.Decode: check value does not fit")
-                Return
-            End If
-        Next
+        Try
+            Using rsa As New RSACryptoServiceProvider
+                rsa.FromXmlString(mPublicKey)
+                If Not rsa.VerifyData(Encoding.ASCII.GetBytes(product & "-" & serial), "SHA256", Convert.FromBase64String(parts(2))) Then
+                    cDebug.Debug("LicenseKey.Decode: signature does not fit")
+                    Return
+                End If
+            End Using
+        Catch ex As Exception
+            cDebug.Debug("LicenseKey.Decode: Err = " & ex.Message)
+            Return
+        End Try
 
         mProductID = product
-        mSerialNo = CInt(serial)
+        mSerialNo = serial
     End Sub
 
 End Class

@@ -109,7 +109,7 @@ Public Class LicenseTests
 
         ' Keys given straight to ChangeLicenseKey (the last with the settings' test product and serial
         ' but a wrong check value): refused, and the evaluation start is kept.
-        For Each key In {"FV1-NOT-A-KEY", "", "0061-00000001-00000000"}
+        For Each key In {"FV1-NOT-A-KEY", "", "97-1-AAAAAAAA"}
             Assert.False(cLicenseManager.ChangeLicenseKey(key))
             Assert.False(cLicenseManager.LicenseValid())
         Next
