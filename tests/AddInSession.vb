@@ -25,7 +25,10 @@ Friend NotInheritable Class AddInSession
                 mHost = New AddInHost(HostStandIn.Mailbox.Load("sample-mailbox.xml"))
                 mHost.Start()
                 mExplorer = New ExplorerForm(mHost)
+                mExplorer.Show()
                 WaitFor(Function() cFolderHandler.FolderListAvailable AndAlso Not cFolderHandler.FolderRefreshRunning, 60)
+                ' The licence reminder of the fresh trial would open over whichever test runs 30 s later.
+                cLicenseManager.LicenseMessageTimer.Stop()
             End If
             Return mHost
         End Get

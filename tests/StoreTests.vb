@@ -70,7 +70,7 @@ Public Class StoreTests
         Try
             AddIn.Application.ActiveExplorer.SelectItems({mail})
             cSelectionChangeHandler.Selection_Changed()
-            Assert.True(done.Wait(10000))
+            AddInSession.WaitFor(Function() done.IsSet, 10)
         Finally
             RemoveHandler cConversationPredictionManager.ConversationListLoaded, handler
         End Try
