@@ -581,12 +581,13 @@ Public NotInheritable Class ThisAddIn
     End Sub
 
     ''' <summary>
-    ''' The finished-event handler is attached on every call and detached again in UpdateReturn.
+    ''' The finished-event handler is attached on every call, before the check starts so that a
+    ''' quick result is not missed, and detached again in UpdateReturn.
     ''' </summary>
     Private Sub CheckForUpdates()
         cUpdateManager.current_version = My.Resources.General.StringAppVersion
-        If cUpdateManager.CheckForUpdates() Then MyRibbon.CheckingForUpdate = True
         AddHandler cUpdateManager.UpdateCheckFinished, AddressOf UpdateReturn
+        If cUpdateManager.CheckForUpdates() Then MyRibbon.CheckingForUpdate = True
     End Sub
 
     Private Sub UpdateReturn(ByVal result As cUpdateManager.UpdateCheckResult)

@@ -368,9 +368,12 @@ Public Class cSelectionChangeHandler
             MyList = ResultListForExplorer
         End If
 
-        ' An empty batch leaves the ribbon slots and FolderSuggestionRunning as they were.
-        ' Nothing is cleared or reloaded.
-        If list.Count = 0 Then Exit Sub
+        ' An empty batch leaves the ribbon slots as they were, but it ends the run as any batch
+        ' does (else the suggestion buttons and shortcuts stay off after an item without any).
+        If list.Count = 0 Then
+            parentAddin.MyRibbon.FolderSuggestionRunning = False
+            Exit Sub
+        End If
 
         For Each PredictionResult As cPredictionResult In list
             With PredictionResult
