@@ -157,7 +157,9 @@ Public Class ChooseFolderForm
 
 
         ' Reading the list's Handle creates the window if needed, so the listener can subclass it.
-        sl = New MyScrollListener(Me.ListViewFolders)
+        ' Mono's Control.FromHandle fails on a subclassed handle (the message loop then ends), and its
+        ' list view scrolls without WM_HSCROLL/WM_VSCROLL, so there is no listener under Mono.
+        If Type.GetType("Mono.Runtime") Is Nothing Then sl = New MyScrollListener(Me.ListViewFolders)
         AddHandler ListViewFolders.ItemChecked, AddressOf ListViewFolders_ItemChecked
         InitiateResizeTimers()
 
@@ -838,6 +840,8 @@ ByVal lParam As Integer) As Integer
 
     Private Function ListView_GetVisibleCount(ByVal hwndlv As IntPtr) As Integer
         Dim nVisible As Integer = SendMessage(hwndlv, LVM_GETCOUNTPERPAGE, 0, 0)
+        ' Mono's list view answers no LVM_ message (0), so the rows below the top one are counted.
+        If nVisible = 0 AndAlso Me.ListViewFolders.TopItem IsNot Nothing Then nVisible = (Me.ListViewFolders.ClientSize.Height - Me.ListViewFolders.TopItem.Bounds.Top) \ Me.ListViewFolders.TopItem.Bounds.Height
         Return nVisible
     End Function
 
@@ -902,6 +906,7 @@ ByVal lParam As Integer) As Integer
 
         If sender Is Me.ButtonExcludeSelectedFolder Then
 
+            cFolderHandler.SaveFoldersToDisk(Me.LastExcludedFolders)
             Me.ButtonUndoLastExclusion.Visible = True
             Me.PanelExclude_ResizeTimer.SetTargetHeigth(Me.PanelExcludeTop.Height + Me.ButtonExcludeSelectedFolder.Height + Me.ButtonUndoLastExclusion.Height)
             Me.PanelExclude_ResizeTimer.Start()

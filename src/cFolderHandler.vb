@@ -185,12 +185,12 @@ Partial Public Class cFolderHandler
         Dim P As New GetFolderProcedurev2
         foldersnew = P.LoadAllFoldersFromOutlook
         Try
-            cSQLiteHandler.LoadExclusionsAndShortcuts(FolderListReady)
-            SaveEverthingToDisk(FolderListReady)
+            cSQLiteHandler.LoadExclusionsAndShortcuts(foldersnew)
+            SaveEverthingToDisk(foldersnew)
 
             If DontCount = False Then sw_notthreaded.Stop()
             If DontCount = False Then AddCounter(sw_notthreaded.ElapsedMilliseconds)
-            cLogManager.LogFolderRefreshedEntry(FolderListReady, False)
+            cLogManager.LogFolderRefreshedEntry(foldersnew, False)
 
         Catch
             cDebug.Debug("cFolderHandler.getCompleteThreadedList: error getting non-threaded list")
@@ -304,14 +304,17 @@ Partial Public Class cFolderHandler
 
     Private Shared Sub FolderAddDetected(ByVal Folder As Outlook.MAPIFolder)
         If Folder IsNot Nothing Then If Debug = True Then cDebug.Debug("cFolderHandler.FolderAddDetected: " & Folder.Name)
+        UpdateFolderListInBackground(True)
     End Sub
 
     Private Shared Sub FolderChangeDetected(ByVal Folder As Outlook.MAPIFolder)
         If Folder IsNot Nothing Then If Debug = True Then cDebug.Debug("cFolderHandler.FolderChangeDetected: " & Folder.Name)
+        UpdateFolderListInBackground(True)
     End Sub
 
     Private Shared Sub FolderRemoveDetected()
         If Debug = True Then cDebug.Debug("cFolderHandler.FolderRemoveDetected")
+        UpdateFolderListInBackground(True)
     End Sub
 
     Private Shared WithEvents TimerForRefreshFolders As System.Timers.Timer

@@ -141,6 +141,8 @@ Public Class cLogManager
         Dim file As System.IO.StreamWriter = Nothing
 
         Try
+            ' Windows always has a desktop folder; under Mono a new home has none until it is made.
+            System.IO.Directory.CreateDirectory(dir)
             file = New System.IO.StreamWriter(filename)
 
             ' Sorts the shared list in place, so anything reading Log afterwards also sees the
