@@ -75,21 +75,28 @@ Friend NotInheritable Class AddInSession
         End While
     End Sub
 
-    ''' <summary>Once a form of this type is open (a modal one included), runs the answer on it, as the user
-    ''' would; the timer ticks inside the modal dialog's message loop.</summary>
-    Public Shared Sub AnswerDialog(Of T As Form)(ByVal answer As Action(Of T))
+    ''' <summary>Once a visible form matches (a modal one included), runs the answer on it, as the user
+    ''' would; the timer ticks inside the modal dialog's message loop. The timer returned is Enabled until it
+    ''' has answered.</summary>
+    Public Shared Function Answer(ByVal match As Func(Of Form, Boolean), ByVal act As Action(Of Form)) As Timer
         Dim timer As New Timer With {.Interval = 100}
         AddHandler timer.Tick, Sub()
                                    For Each f As Form In Application.OpenForms
-                                       If TypeOf f Is T AndAlso f.Visible Then
+                                       If f.Visible AndAlso match(f) Then
                                            timer.Stop()
                                            timer.Dispose()
-                                           answer(CType(f, T))
+                                           act(f)
                                            Exit For
                                        End If
                                    Next
                                End Sub
         timer.Start()
+        Return timer
+    End Function
+
+    ''' <summary>Answer, for the first open form of this type.</summary>
+    Public Shared Sub AnswerDialog(Of T As Form)(ByVal answer As Action(Of T))
+        AddInSession.Answer(Function(f) TypeOf f Is T, Sub(f) answer(CType(f, T)))
     End Sub
 
     ''' <summary>Clicks the ribbon control with this tag as a user does, after the ribbon has asked its callbacks again.</summary>

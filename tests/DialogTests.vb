@@ -52,24 +52,8 @@ Public Class DialogTests
         c.GetType().GetMethod(onEvent, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {e.GetType()}, Nothing).Invoke(c, {e})
     End Sub
 
-    ''' <summary>Answers the next dialog that matches (Mono's MessageBoxForm for MsgBox) from a timer.</summary>
-    Private Shared Function Answer(match As Func(Of Form, Boolean), act As Action(Of Form)) As Timer
-        Dim timer As New Timer With {.Interval = 100}
-        AddHandler timer.Tick, Sub()
-                                   For Each f As Form In Application.OpenForms
-                                       If f.Visible AndAlso match(f) Then
-                                           timer.Stop()
-                                           act(f)
-                                           Exit For
-                                       End If
-                                   Next
-                               End Sub
-        timer.Start()
-        Return timer
-    End Function
-
     Private Shared Function AnswerMsgBox(result As DialogResult) As Timer
-        Return Answer(Function(f) f.GetType().Name = "MessageBoxForm", Sub(f) f.DialogResult = result)
+        Return AddInSession.Answer(Function(f) f.GetType().Name = "MessageBoxForm", Sub(f) f.DialogResult = result)
     End Function
 
     ''' <summary>Opens the dialog through the ribbon, lets the user act on it, then closes it with Esc.</summary>
@@ -298,7 +282,7 @@ Public Class DialogTests
     <Fact>
     Public Sub AdminEntryStringAsksThePasswordAndTogglesAdminMode()
         Dim inputBox = Function(f As Form) f.GetType() Is GetType(Form) AndAlso f.Modal
-        Dim typePassword = Function(password As String) Answer(inputBox, Sub(f)
+        Dim typePassword = Function(password As String) AddInSession.Answer(inputBox, Sub(f)
                                                                              AllControls(f).OfType(Of TextBox).First().Text = password
                                                                              AllControls(f).OfType(Of Button).First().PerformClick()
                                                                          End Sub)

@@ -47,20 +47,14 @@ Public Class JobTests
     ''' <summary>Once a form of this kind is open, answers it (from a timer, so inside a modal loop); if the
     ''' answer leaves it open, it is closed so that the test goes on.</summary>
     Private Sub Answer(isIt As Func(Of Form, Boolean), answerIt As Action(Of Form))
-        Dim timer As New Timer With {.Interval = 100}
-        mTimers.Add(timer)
-        AddHandler timer.Tick, Sub()
-                                   Dim f = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(o) o.Visible AndAlso isIt(o))
-                                   If f Is Nothing Then Return
-                                   timer.Stop()
-                                   If f.InvokeRequired Then
-                                       f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
-                                       Return
-                                   End If
-                                   answerIt(f)
-                                   If f.DialogResult = DialogResult.None Then f.Close()
-                               End Sub
-        timer.Start()
+        mTimers.Add(AddInSession.Answer(isIt, Sub(f)
+                                                  If f.InvokeRequired Then
+                                                      f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
+                                                      Return
+                                                  End If
+                                                  answerIt(f)
+                                                  If f.DialogResult = DialogResult.None Then f.Close()
+                                              End Sub))
     End Sub
 
     ''' <summary>Types the name into the picker's search box and presses Enter there.</summary>
