@@ -23,7 +23,9 @@ Public Class OptionsForm
         If mlicense_forced Then
             InitiateTabLicense()
 
-            'remove all other tabs to force a license
+            'remove all other tabs to force a license; License is selected first, as Mono shows no page
+            'in place of a removed selected one
+            TabControlOptions.SelectedTab = TabPageLicense
             TabControlOptions.TabPages.Remove(TabPageRefresh)
             TabControlOptions.TabPages.Remove(TabPageShortcuts)
             TabControlOptions.TabPages.Remove(TabPageSearch)

@@ -88,7 +88,7 @@ Public NotInheritable Class ThisAddIn
     ''' <summary>
     ''' Joins the add-in's parts once Outlook has had TimeDelayAtStartInSeconds to finish its own
     ''' start: the handlers get the add-in, the ribbon follows the store and folder-list events, the
-    ''' explorer and inspector events are handled, and the folder list is loaded.
+    ''' explorer and inspector events are handled, and the store and folder lists are loaded.
     ''' </summary>
     Private Sub StartupBackGroundWorker_DoWork() Handles StartupBackGroundWorker.DoWork
         Threading.Thread.Sleep(My.MySettings.Default.TimeDelayAtStartInSeconds * 1000)
@@ -99,6 +99,7 @@ Public NotInheritable Class ThisAddIn
         cSQLiteKeywordsPredictionManager.Addin = Me
         AddHandler cStoreHandler.StoreListChange, AddressOf RibbonUpdate
         AddHandler cFolderHandler.FolderListChange, AddressOf RibbonUpdate
+        cStoreHandler.AllStores()
         cFolderHandler.Initialize(Me)
         If My.MySettings.Default.SettingOptionRefreshMinutes Then cFolderHandler.StartTimerForRefreshFolders()
         Inspectors = Application.Inspectors
@@ -530,6 +531,7 @@ Public NotInheritable Class ThisAddIn
             End With
             FormOpen = False
             opf.Dispose()
+            opf = Nothing
 
         End If
     End Sub

@@ -388,6 +388,41 @@ Public Class DialogTests
     End Sub
 #End Region
 
+#Region "Licence reminder"
+    ''' <summary>The trial's reminder, as the start sets it but after a second, is answered OK; the licence
+    ''' dialog it asks for must open, and is handed to act before Esc closes it.</summary>
+    Private Shared Sub ReminderOpensTheLicenceDialog(act As Action(Of OptionsForm))
+        Dim opened As Boolean
+        Settings.LicenseMessageDelayInSeconds = 1
+        cLicenseManager.CheckLicenseOnStartup(AddIn.MyRibbon)
+        Dim reminder = AnswerMsgBox(DialogResult.OK)
+        Dim dialog = AddInSession.Answer(Function(f) TypeOf f Is OptionsForm, Sub(f)
+                                                                                  opened = True
+                                                                                  act(CType(f, OptionsForm))
+                                                                                  Press(f, Keys.Escape)
+                                                                              End Sub)
+        Try
+            AddInSession.WaitFor(Function() Not reminder.Enabled)
+            AddInSession.WaitFor(Function() opened AndAlso Not Application.OpenForms.OfType(Of OptionsForm).Any(), 5)
+        Finally
+            dialog.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ReminderOpensTheLicencePageWithItsFields()
+        Dim fieldsShown As Boolean
+        ReminderOpensTheLicenceDialog(Sub(f) fieldsShown = f.TextBoxLicenseValid.Visible And f.ButtonLicenseEnterRemove.Visible)
+        Assert.True(fieldsShown)
+    End Sub
+
+    <Fact>
+    Public Sub ReminderOpensTheLicenceDialogAfterOptionsWasClosed()
+        OpenFromRibbon(Of OptionsForm)("Options", Sub(f) Return)
+        ReminderOpensTheLicenceDialog(Sub(f) Return)
+    End Sub
+#End Region
+
 #Region "Stores"
     <Fact>
     Public Sub StoreUncheckedInTheStoreFormLeavesThePickerAtOnceButTheLastOneStays()

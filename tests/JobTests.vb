@@ -98,6 +98,34 @@ Public Class JobTests
         Assert.False(ribbon.EnabledOf("FolderMove"))
     End Sub
 
+    ''' <summary>The add-in's next start, in a domain of its own (Globals.ThisAddIn is set once a domain), on the
+    ''' data this run left: the folder list is read from the database.</summary>
+    Public Class NextStart
+        Inherits MarshalByRefObject
+
+        Public Function StoresButtonShown() As Boolean
+            Dim host As New AddInHost(HostStandIn.Mailbox.Load("sample-mailbox.xml"))
+            host.Start()
+            cLicenseManager.LicenseMessageTimer.Stop()
+            Dim ribbon = host.CreateRibbonBar("Microsoft.Outlook.Explorer")
+            AddInSession.WaitFor(Function() cFolderHandler.FolderListAvailable)
+            ribbon.Reload()
+            Return ribbon.VisibleOf("Stores")
+        End Function
+    End Class
+
+    <Fact>
+    Public Sub NextStartShowsTheStoresButtonForTwoStores()
+        Assert.True(cFolderHandler.FolderListAvailable)
+        Dim domain = AppDomain.CreateDomain("NextStart", Nothing, AppDomain.CurrentDomain.SetupInformation)
+        Try
+            Dim start = CType(domain.CreateInstanceAndUnwrap(GetType(NextStart).Assembly.FullName, GetType(NextStart).FullName), NextStart)
+            Assert.True(start.StoresButtonShown())
+        Finally
+            AppDomain.Unload(domain)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub GoToShowsTheFolderChosenInThePicker()
         ChooseInPicker("Apoll")

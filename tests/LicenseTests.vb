@@ -97,9 +97,7 @@ Public Class LicenseTests
                                End Sub
         timer.Start()
         Try
-            ' Mono leaves the only remaining tab page hidden after the others are removed, so the
-            ' click goes to the button's handler as a user's click would.
-            GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form.ButtonLicenseEnterRemove, {EventArgs.Empty})
+            form.ButtonLicenseEnterRemove.PerformClick()
         Finally
             timer.Dispose()
         End Try
