@@ -610,7 +610,7 @@ Public NotInheritable Class ThisAddIn
         OpenOptionsForm(6)
     End Sub
 
-    Private Sub CurrentExplorer_InlineResponse()
+    Private Sub CurrentExplorer_InlineResponse() Handles CurrentExplorer.InlineResponse
         cDebug.Debug("CurrentExplorer_InlineResponse.Start")
     End Sub
 

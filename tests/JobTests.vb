@@ -17,10 +17,12 @@ Public Class JobTests
     Private ReadOnly mHomes As New List(Of Tuple(Of Object, Outlook.MAPIFolder))
     Private ReadOnly mWindows As New List(Of Form)
     Private ReadOnly mTimers As New List(Of Timer)
+    Private ReadOnly mReplies As New List(Of Outlook.MailItem)
 
     Public Sub Dispose() Implements IDisposable.Dispose
         mTimers.ForEach(Sub(t) t.Dispose())
         mWindows.ForEach(Sub(w) w.Close())
+        mReplies.ForEach(Sub(m) m.SetConversation(Nothing, Nothing))
         For Each h In mHomes
             If h.Item1.Parent IsNot h.Item2 Then h.Item1.Move(h.Item2)
         Next
@@ -200,6 +202,62 @@ Public Class JobTests
         Assert.True(AddInSession.Click(compose.Ribbon, "FolderMoveAfterSending"))
         Assert.True(compose.Send())
         Assert.Same(Folder("Finance", "Budget"), compose.Mail.Parent)
+    End Sub
+
+    ''' <summary>Waits until the ribbon shows this folder on the control, once the suggestions are done.</summary>
+    Private Shared Sub WaitForSuggestion(ribbon As RibbonBar, tag As String, folder As String)
+        AddInSession.WaitFor(Function()
+                                 ribbon.Reload()
+                                 Return Not MyRibbon.FolderSuggestionRunning AndAlso ribbon.LabelOf(tag) = folder
+                             End Function)
+    End Sub
+
+    ''' <summary>A reply window; Dispose closes it and moves the sent copy to Deleted Items, out of the conversation.</summary>
+    Private Function Replied(reply As ComposeForm) As ComposeForm
+        mWindows.Add(reply)
+        mReplies.Add(reply.Mail)
+        mHomes.Add(Tuple.Create(CObj(reply.Mail), CType(Folder("Deleted Items"), Outlook.MAPIFolder)))
+        Return reply
+    End Function
+
+    <Fact>
+    Public Sub ReplysSuggestedFolderReceivesTheSentCopy()
+        Dim mail = MailIn("Budget planning 2027", "Inbox")
+        SelectMails(mail)
+        Dim read = Explorer.OpenItem(mail)
+        mWindows.Add(read)
+        Dim reply = Replied(read.Reply())
+        WaitForSuggestion(reply.Ribbon, "WriteMessageFolder1", "Budget")
+        Assert.True(AddInSession.Click(reply.Ribbon, "WriteMessageFolder1"))
+        Assert.True(reply.Send())
+        Assert.Same(Folder("Finance", "Budget"), reply.Mail.Parent)
+    End Sub
+
+    <Fact>
+    Public Sub InlineReplysSuggestedFolderReceivesTheSentCopy()
+        SelectMails(MailIn("Budget planning 2027", "Inbox"))
+        Dim reply = Replied(Explorer.ReplyInline())
+        WaitForSuggestion(Explorer.Ribbon, "WriteMessageInlineFolder1", "Budget")
+        Assert.True(AddInSession.Click(Explorer.Ribbon, "WriteMessageInlineFolder1"))
+        Assert.True(reply.Send())
+        Assert.Same(Folder("Finance", "Budget"), reply.Mail.Parent)
+        Assert.False(Explorer.Ribbon.VisibleOf("WriteMessageInlineFolder1"))
+    End Sub
+
+    <Fact>
+    Public Sub FolderRenamedInOutlookShowsItsNewNameInThePickerAfterTheSwitchToIt()
+        Dim zeus = Folder("Inbox", "Projects", "Zeus")
+        zeus.Name = "Zeus 2027"
+        Try
+            App.ActiveExplorer().CurrentFolder = zeus
+            Dim names As String() = Nothing
+            Answer(Function(f) TypeOf f Is ChooseFolderForm, Sub(f) names = (From i As ListViewItem In CType(f, ChooseFolderForm).ListViewFolders.Items Select i.Text).ToArray())
+            Assert.True(AddInSession.Click(Explorer.Ribbon, "FolderSwitch"))
+            Assert.Contains("Zeus 2027", names)
+        Finally
+            zeus.Name = "Zeus"
+            App.ActiveExplorer().CurrentFolder = zeus
+        End Try
     End Sub
 
     ''' <summary>Clicks Refresh in the More menu and waits until the new list is in place.</summary>

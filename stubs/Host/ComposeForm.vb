@@ -1,6 +1,9 @@
-' Stand-in for Outlook's inspector window on a new mail: recipient, subject and Send under the compose
-' ribbon. Opening it creates the mail; Send raises ItemSend and files the sent copy.
+' Stand-in for Outlook's inspector window on a new mail or a reply draft: recipient, subject and Send under
+' the compose ribbon; or, inline, the same fields inside the explorer, without an inspector or a ribbon of its
+' own. Opening it on no mail creates one; Send raises ItemSend and files the sent copy.
+Imports System.Collections
 Imports System.Drawing
+Imports System.Linq
 Imports System.Windows.Forms
 Imports Outlook = Microsoft.Office.Interop.Outlook
 
@@ -15,11 +18,13 @@ Public Class ComposeForm
     Public WithEvents SubjectBox As New TextBox With {.Dock = DockStyle.Fill}
     Private WithEvents mSend As New Button With {.Text = "Send"}
 
-    Public Sub New(ByVal host As AddInHost)
+    Public Sub New(ByVal host As AddInHost, Optional ByVal mail As Outlook.MailItem = Nothing, Optional ByVal inline As Boolean = False)
         mHost = host
-        mMail = host.Application.CreateMail()
-        mInspector = host.Application.Inspectors.Add(mMail)
-        Text = "New mail"
+        mMail = If(mail, host.Application.CreateMail())
+        ToBox.Text = String.Join("; ", CType(mMail.Recipients(), IEnumerable).Cast(Of Outlook.Recipient)().Select(Function(r) r.Address))
+        SubjectBox.Text = mMail.Subject
+        If Not inline Then mInspector = host.Application.Inspectors.Add(mMail)
+        Text = If(mail Is Nothing, "New mail", mMail.Subject)
         Size = New Size(800, 400)
         KeyPreview = True
         Dim grid As New TableLayoutPanel With {.Dock = DockStyle.Top, .ColumnCount = 2, .AutoSize = True}
@@ -31,8 +36,15 @@ Public Class ComposeForm
         grid.Controls.Add(SubjectBox)
         grid.Controls.Add(mSend)
         Controls.Add(grid)
-        mRibbon = host.CreateRibbonBar("Microsoft.Outlook.Mail.Compose")
-        Controls.Add(mRibbon)
+        If inline Then
+            TopLevel = False
+            FormBorderStyle = FormBorderStyle.None
+            Dock = DockStyle.Bottom
+            Height = grid.PreferredSize.Height
+        Else
+            mRibbon = host.CreateRibbonBar("Microsoft.Outlook.Mail.Compose")
+            Controls.Add(mRibbon)
+        End If
     End Sub
 
     Public ReadOnly Property Mail As Outlook.MailItem

@@ -1,6 +1,7 @@
 ' Stand-in for Outlook's explorer window: the folder tree of all stores, the item list of the current folder,
-' the explorer ribbon and a New mail button. Selecting a folder sets CurrentFolder (FolderSwitch), selecting
-' items raises SelectionChange, double click or Enter opens an item in a read window.
+' the explorer ribbon, New mail and Reply buttons. Selecting a folder sets CurrentFolder (FolderSwitch), selecting
+' items raises SelectionChange, double click or Enter opens an item in a read window, Reply opens a reply to the
+' selected mail inline below the list. The tree's context menu adds a subfolder or renames the folder.
 Imports System.Collections
 Imports System.Collections.Generic
 Imports System.Drawing
@@ -16,6 +17,10 @@ Public Class ExplorerForm
     Private WithEvents mTree As New TreeView With {.Dock = DockStyle.Fill, .HideSelection = False}
     Private WithEvents mList As New ListView With {.Dock = DockStyle.Fill, .View = View.Details, .FullRowSelect = True, .MultiSelect = True, .HideSelection = False}
     Private WithEvents mNewMail As New ToolStripButton("New mail")
+    Private WithEvents mReply As New ToolStripButton("Reply")
+    Private WithEvents mInline As ComposeForm
+    Private WithEvents mNewFolder As New ToolStripMenuItem("New folder")
+    Private WithEvents mRenameFolder As New ToolStripMenuItem("Rename folder")
     Private WithEvents mRibbon As RibbonBar
     Private WithEvents mTimer As New Timer With {.Interval = 1000}
     Private mTreeShape As String = ""
@@ -27,17 +32,22 @@ Public Class ExplorerForm
         mExplorer = host.Application.ActiveExplorer()
         Text = "Outlook stand-in - " & host.Application.Session.CurrentUser.Address
         Size = New Size(1100, 650)
+        ' In the middle of the screen, so that dialogs centred on it (the picker is 956 px tall) fit on the screen.
+        StartPosition = FormStartPosition.CenterScreen
         mRibbon = host.CreateRibbonBar("Microsoft.Outlook.Explorer")
         mList.Columns.Add("Subject", 400)
         mList.Columns.Add("From", 200)
         mList.Columns.Add("To", 200)
         Dim split As New SplitContainer With {.Dock = DockStyle.Fill}
         split.Panel1.Controls.Add(mTree)
+        mTree.ContextMenuStrip = New ContextMenuStrip
+        mTree.ContextMenuStrip.Items.AddRange({mNewFolder, mRenameFolder})
         split.Panel2.Controls.Add(mList)
         Controls.Add(split)
         Controls.Add(mRibbon)
         Dim hostBar As New ToolStrip With {.GripStyle = ToolStripGripStyle.Hidden}
         hostBar.Items.Add(mNewMail)
+        hostBar.Items.Add(mReply)
         Controls.Add(hostBar)
         split.SplitterDistance = 250
         RefreshView()
@@ -63,6 +73,26 @@ Public Class ExplorerForm
         f.Show()
         Return f
     End Function
+
+    ''' <summary>Opens a reply to the first selected mail inline, as the Reply button does: below the item list, as
+    ''' the explorer's inline response, with the ribbon's Compose Tools tab set shown while it is open. Nothing when
+    ''' no mail is selected or a reply is open already.</summary>
+    Public Function ReplyInline() As ComposeForm
+        Dim mail = TryCast(mExplorer.Selection.Cast(Of Object)().FirstOrDefault(), Outlook.MailItem)
+        If mail Is Nothing OrElse mInline IsNot Nothing Then Return Nothing
+        mInline = New ComposeForm(mHost, mail.Reply(), True)
+        mList.Parent.Controls.Add(mInline)
+        mInline.Show()
+        mExplorer.SetInlineResponse(mInline.Mail)
+        mRibbon.ShowTabSet("TabComposeTools", True)
+        Return mInline
+    End Function
+
+    Private Sub mInline_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles mInline.FormClosed
+        mInline = Nothing
+        mExplorer.SetInlineResponse(Nothing)
+        mRibbon.ShowTabSet("TabComposeTools", False)
+    End Sub
 
     ''' <summary>Shows the mailbox as it is now: the folder tree, the current folder and its items, keeping the
     ''' explorer's selection to the items still in the folder.</summary>
@@ -165,6 +195,28 @@ Public Class ExplorerForm
 
     Private Sub mNewMail_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mNewMail.Click
         NewMail()
+    End Sub
+
+    Private Sub mReply_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mReply.Click
+        ReplyInline()
+    End Sub
+
+    ''' <summary>A right click selects the folder, so the context menu acts on it.</summary>
+    Private Sub mTree_NodeMouseClick(ByVal sender As Object, ByVal e As TreeNodeMouseClickEventArgs) Handles mTree.NodeMouseClick
+        If e.Button = MouseButtons.Right Then mTree.SelectedNode = e.Node
+    End Sub
+
+    ''' <summary>Adds a subfolder to the selected folder: its Folders raise FolderAdd.</summary>
+    Private Sub mNewFolder_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mNewFolder.Click
+        Dim name = InputBox("Name of the new folder", "New folder")
+        If name <> "" Then CType(mTree.SelectedNode.Tag, Outlook.MAPIFolder).Folders.Add(name)
+    End Sub
+
+    ''' <summary>Renames the selected folder: its parent's Folders raise FolderChange.</summary>
+    Private Sub mRenameFolder_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mRenameFolder.Click
+        Dim folder = CType(mTree.SelectedNode.Tag, Outlook.MAPIFolder)
+        Dim name = InputBox("New name of the folder", "Rename folder", folder.Name)
+        If name <> "" Then folder.Name = name
     End Sub
 
     Private Sub OnMailboxChanged() Handles mExplorer.FolderSwitch, mExplorer.SelectionChange, mRibbon.ControlClicked, mTimer.Tick

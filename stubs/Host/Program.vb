@@ -28,7 +28,7 @@ Public Module Program
 
         Public Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
             If m.Msg <> &H201 AndAlso m.Msg <> &H204 Then Return False ' WM_LBUTTONDOWN, WM_RBUTTONDOWN
-            Dim f = Control.FromHandle(m.HWnd)?.FindForm()
+            Dim f = Control.FromHandle(m.HWnd)?.TopLevelControl
             If TypeOf f Is ExplorerForm Then
                 mApp.Activate(mApp.ActiveExplorer())
             ElseIf TypeOf f Is ReadForm Then

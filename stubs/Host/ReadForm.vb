@@ -1,5 +1,5 @@
 ' Stand-in for Outlook's inspector window on a received item: its subject, sender and recipients under the
-' read ribbon.
+' read ribbon, and Reply, which opens a compose window on a reply draft of a mail.
 Imports System.Collections
 Imports System.Drawing
 Imports System.Linq
@@ -12,6 +12,7 @@ Public Class ReadForm
     Private mHost As AddInHost
     Private mInspector As Outlook.Inspector
     Private mRibbon As RibbonBar
+    Private WithEvents mReply As New ToolStripButton("Reply")
 
     Public Sub New(ByVal host As AddInHost, ByVal inspector As Outlook.Inspector)
         mHost = host
@@ -25,6 +26,21 @@ Public Class ReadForm
                      .Text = "From: " & CStr(item.SenderEmailAddress) & vbCrLf & "To: " & recipients & vbCrLf & "Subject: " & CStr(item.Subject)})
         mRibbon = host.CreateRibbonBar("Microsoft.Outlook.Mail.Read")
         Controls.Add(mRibbon)
+        Dim hostBar As New ToolStrip With {.GripStyle = ToolStripGripStyle.Hidden}
+        hostBar.Items.Add(mReply)
+        Controls.Add(hostBar)
+        mReply.Enabled = TypeOf item Is Outlook.MailItem
+    End Sub
+
+    ''' <summary>Opens a compose window on a reply draft of the mail, as the Reply button does.</summary>
+    Public Function Reply() As ComposeForm
+        Dim f As New ComposeForm(mHost, CType(mInspector.CurrentItem, Outlook.MailItem).Reply())
+        f.Show()
+        Return f
+    End Function
+
+    Private Sub mReply_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mReply.Click
+        Reply()
     End Sub
 
     Public ReadOnly Property Inspector As Outlook.Inspector

@@ -1,8 +1,10 @@
 ' Stand-in for the add-in's part of an Office ribbon in one window: the controls of one customUI markup
-' (group, button, menu with its buttons, separator). Each control asks the callbacks named in the markup, by
-' name, for its label, image, enabled, visible, screentip and supertip; a click calls its onAction.
+' (group, button, menu with its buttons, separator); the groups of a contextual tab set only while the window
+' shows that tab set. Each control asks the callbacks named in the markup, by name, for its label, image,
+' enabled, visible, screentip and supertip; a click calls its onAction.
 Imports System.Collections.Generic
 Imports System.Drawing
+Imports System.Linq
 Imports System.Reflection
 Imports System.Windows.Forms
 Imports System.Xml.Linq
@@ -13,6 +15,7 @@ Public Class RibbonBar
 
     Private mCallbacks As Object
     Private mControls As New List(Of cRibbonControl)
+    Private mTabSets As New List(Of String)
 
     ''' <summary>Raised after a control's onAction has run.</summary>
     Public Event ControlClicked As EventHandler
@@ -88,6 +91,16 @@ Public Class RibbonBar
         For Each c In mControls
             c.Item.Available = IsShown(c)
         Next
+        ' Mono lays the bar out anew only when asked, so a control shown now would stay without a place.
+        PerformLayout()
+    End Sub
+
+    ''' <summary>Shows or hides the contextual tab set with this idMso, as Office does while the window has
+    ''' what it is for (TabComposeTools: an inline reply).</summary>
+    Public Sub ShowTabSet(ByVal idMso As String, ByVal shown As Boolean)
+        mTabSets.Remove(idMso)
+        If shown Then mTabSets.Add(idMso)
+        Reload()
     End Sub
 
     ''' <summary>Clicks the control with this tag as a user does: only if it is shown and enabled, and so is
@@ -112,7 +125,8 @@ Public Class RibbonBar
         Return Find(tag).Enabled
     End Function
 
-    ''' <summary>Whether the control is shown: it and the group or menu it is in are visible.</summary>
+    ''' <summary>Whether the control is shown: it and the group or menu it is in are visible, and so is the
+    ''' contextual tab set it is in, if any.</summary>
     Public Function VisibleOf(ByVal tag As String) As Boolean
         Return IsShown(Find(tag))
     End Function
@@ -125,7 +139,7 @@ Public Class RibbonBar
 
     Private Function IsShown(ByVal c As cRibbonControl) As Boolean
         While c IsNot Nothing
-            If Not c.Visible Then Return False
+            If Not c.Visible OrElse (c.TabSet IsNot Nothing AndAlso Not mTabSets.Contains(c.TabSet)) Then Return False
             c = c.Parent
         End While
         Return True
@@ -164,11 +178,14 @@ Public Class RibbonBar
         Friend ReadOnly Parent As cRibbonControl
         Friend Visible As Boolean = True
         Friend Enabled As Boolean = True
+        ''' <summary>The idMso of the contextual tab set the control is in, or Nothing.</summary>
+        Friend ReadOnly TabSet As String
 
         Friend Sub New(ByVal markup As XElement, ByVal item As ToolStripItem, ByVal parent As cRibbonControl)
             Me.Markup = markup
             Me.Item = item
             Me.Parent = parent
+            TabSet = CStr(markup.Ancestors().FirstOrDefault(Function(a) a.Name.LocalName = "tabSet")?.Attribute("idMso"))
         End Sub
 
         Public ReadOnly Property Id As String Implements IRibbonControl.Id

@@ -542,6 +542,16 @@ Namespace Microsoft.Office.Interop.Outlook
         End Sub
         ''' <summary>Where the sent copy is filed; Nothing means Sent Items.</summary>
         Public Property SaveSentMessageFolder As MAPIFolder
+
+        ''' <summary>A new reply draft, not saved: "RE: " and the subject, the sender as recipient, in this mail's
+        ''' conversation as an answer to it.</summary>
+        Public Function Reply() As MailItem
+            Dim draft = CType(Parent, Folder).mStore.Session.Application.CreateMail()
+            draft.Subject = "RE: " & Subject
+            draft.Recipients().Add(SenderEmailAddress)
+            draft.SetConversation(ConversationID, Me)
+            Return draft
+        End Function
     End Class
 
     Public Class MeetingItem
@@ -637,14 +647,17 @@ Namespace Microsoft.Office.Interop.Outlook
 
     Public Delegate Sub ExplorerEvents_10_SelectionChangeEventHandler()
     Public Delegate Sub ExplorerEvents_10_FolderSwitchEventHandler()
+    Public Delegate Sub ExplorerEvents_10_InlineResponseEventHandler(ByVal Item As Object)
 
     Public Class Explorer
         Private mApp As Application
         Private mFolder As MAPIFolder
         Private mSelection As New Selection
+        Private mInlineResponse As Object
 
         Public Event SelectionChange As ExplorerEvents_10_SelectionChangeEventHandler
         Public Event FolderSwitch As ExplorerEvents_10_FolderSwitchEventHandler
+        Public Event InlineResponse As ExplorerEvents_10_InlineResponseEventHandler
 
         Friend Sub New(ByVal app As Application)
             mApp = app
@@ -670,12 +683,18 @@ Namespace Microsoft.Office.Interop.Outlook
             End Get
         End Property
 
-        ''' <summary>No inline reply is ever open in this stand-in.</summary>
+        ''' <summary>The draft of the reply open inline in the explorer, or Nothing.</summary>
         Public ReadOnly Property ActiveInlineResponse As Object
             Get
-                Return Nothing
+                Return mInlineResponse
             End Get
         End Property
+
+        ''' <summary>Host side: a reply opens inline (raising InlineResponse), or Nothing once it is closed.</summary>
+        Public Sub SetInlineResponse(ByVal item As Object)
+            mInlineResponse = item
+            If item IsNot Nothing Then RaiseEvent InlineResponse(item)
+        End Sub
 
         ''' <summary>Host side: the user selects items of the current folder.</summary>
         Public Sub SelectItems(ByVal items As IEnumerable(Of Object))
