@@ -247,6 +247,7 @@ Public Class JobTests
     <Fact>
     Public Sub FolderRenamedInOutlookShowsItsNewNameInThePickerAfterTheSwitchToIt()
         Dim zeus = Folder("Inbox", "Projects", "Zeus")
+        App.ActiveExplorer().CurrentFolder = Folder("Inbox")
         zeus.Name = "Zeus 2027"
         Try
             App.ActiveExplorer().CurrentFolder = zeus
@@ -256,6 +257,7 @@ Public Class JobTests
             Assert.Contains("Zeus 2027", names)
         Finally
             zeus.Name = "Zeus"
+            App.ActiveExplorer().CurrentFolder = Folder("Inbox")
             App.ActiveExplorer().CurrentFolder = zeus
         End Try
     End Sub
