@@ -6,6 +6,16 @@ Imports HostStandIn.Host
 ' the collection "AddIn" and run one after another.
 <CollectionDefinition("AddIn", DisableParallelization:=True)>
 Public Class AddInCollection
+    Implements ICollectionFixture(Of AddInSessionEnd)
+End Class
+
+''' <summary>Once the collection has run, stops the started add-in's timers (see AddInSession.StopTimers).</summary>
+Public Class AddInSessionEnd
+    Implements IDisposable
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If AddInSession.Started Then AddInSession.StopTimers(AddInSession.AddIn)
+    End Sub
 End Class
 
 Friend NotInheritable Class AddInSession
@@ -17,6 +27,22 @@ Friend NotInheritable Class AddInSession
             Return Folders_V1.My.MySettings.Default
         End Get
     End Property
+
+    Friend Shared ReadOnly Property Started As Boolean
+        Get
+            Return mHost IsNot Nothing
+        End Get
+    End Property
+
+    ''' <summary>Stops the add-in's repeating timers: the inspection timer, every 100 ms once a mail was opened
+    ''' (the add-in keeps the mails it tracks), and the start-up timer, every 2 s until a mail is selected. Mono
+    ''' aborts the timers' thread when a domain is unloaded or the run ends, and an abort that meets a tick being
+    ''' scheduled ends the run in an error and a hang instead of the results.</summary>
+    Friend Shared Sub StopTimers(ByVal addIn As ThisAddIn)
+        Const Fields = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        CType(GetType(ThisAddIn).GetProperty("inspection_timer", Fields).GetValue(addIn), Timers.Timer).Stop()
+        CType(GetType(ThisAddIn).GetField("TimerForFirstItemSelected", Fields).GetValue(addIn), Timers.Timer)?.Stop()
+    End Sub
 
     ''' <summary>The host with the add-in started and its folder list loaded.</summary>
     Public Shared ReadOnly Property Host As AddInHost

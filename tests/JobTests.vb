@@ -112,6 +112,7 @@ Public Class JobTests
             Dim ribbon = host.CreateRibbonBar("Microsoft.Outlook.Explorer")
             AddInSession.WaitFor(Function() cFolderHandler.FolderListAvailable)
             ribbon.Reload()
+            AddInSession.StopTimers(CType(host.AddIn, ThisAddIn))
             Return ribbon.VisibleOf("Stores")
         End Function
     End Class
