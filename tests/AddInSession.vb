@@ -91,6 +91,16 @@ Friend NotInheritable Class AddInSession
         Return CType(f, Outlook.Folder)
     End Function
 
+    ''' <summary>Takes the shortcuts and exclusions that a test set off all folders, in the list and on disk.</summary>
+    Friend Shared Sub ClearFolderMarks()
+        For Each f In cFolderHandler.CurrentFolderList()
+            f.Shortcut = ""
+            f.FastShortcut = False
+            f.Excluded = False
+        Next
+        cFolderHandler.SaveFoldersToDisk(cFolderHandler.CurrentFolderList())
+    End Sub
+
     ''' <summary>Waits, keeping the windows' messages flowing, until the condition holds.</summary>
     Public Shared Sub WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal seconds As Integer = 20)
         Dim until = DateTime.Now.AddSeconds(seconds)

@@ -26,12 +26,7 @@ Public Class DialogTests
         Settings.Save()
         cLanguageManager.ReloadSetting()
         If Not Settings.SettingOptionRefreshMinutes Then cFolderHandler.StopTimerForRefreshFolders()
-        For Each f In cFolderHandler.CurrentFolderList()
-            f.Shortcut = ""
-            f.FastShortcut = False
-            f.Excluded = False
-        Next
-        cFolderHandler.SaveFoldersToDisk(cFolderHandler.CurrentFolderList())
+        AddInSession.ClearFolderMarks()
         AddInSession.Explorer.Ribbon.Reload()
     End Sub
 

@@ -85,12 +85,7 @@ Public Class SQLiteTests
             check()
         Finally
             RemoveHandler cFolderHandler.FolderListChange, handler
-            For Each f In cFolderHandler.CurrentFolderList()
-                f.Shortcut = ""
-                f.FastShortcut = False
-                f.Excluded = False
-            Next
-            cFolderHandler.SaveFoldersToDisk(cFolderHandler.CurrentFolderList())
+            AddInSession.ClearFolderMarks()
         End Try
     End Sub
 
