@@ -1182,8 +1182,9 @@ ByVal lParam As Integer) As Integer
         newfolders = cFolderHandler.CurrentFolderList(True, False)
 
         Me.ButtonUndoLastExclusion.Visible = False
-        ' The undo record refers to folder objects that the new list replaces.
+        ' The undo records refer to folder objects that the new list replaces.
         Me.LastExcludedFolders.Clear()
+        Me.LastIncludedFolders.Clear()
 
         Me.ButtonRefreshList.Text = cLanguageManager.getRMValue("ChooseFolder_ButtonRefresh")
 
@@ -1210,7 +1211,7 @@ ByVal lParam As Integer) As Integer
                 CheckForReturn = True
                 Me.DialogResult = DialogResult.OK
             End If
-            Return False
+            Return CheckForReturn
 
         End If
     End Function

@@ -80,7 +80,7 @@ Public Class LogForm
         ' the date column refits the log column instead.
         If e.ColumnIndex = 1 And Me.ColumnWidthChangingAllowed = False Then
             e.Cancel = True
-        Else
+        ElseIf e.ColumnIndex <> 1 Then
             Call Form_Resize(Nothing, Nothing)
         End If
 

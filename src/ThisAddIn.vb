@@ -583,11 +583,13 @@ Public NotInheritable Class ThisAddIn
     End Sub
 
     ''' <summary>
-    ''' The finished-event handler is attached on every call, before the check starts so that a
-    ''' quick result is not missed, and detached again in UpdateReturn.
+    ''' The finished-event handler is attached once on every call (a handler left by a check that
+    ''' did not start is removed first), before the check starts so that a quick result is not
+    ''' missed, and detached again in UpdateReturn.
     ''' </summary>
     Private Sub CheckForUpdates()
         cUpdateManager.current_version = My.Resources.General.StringAppVersion
+        RemoveHandler cUpdateManager.UpdateCheckFinished, AddressOf UpdateReturn
         AddHandler cUpdateManager.UpdateCheckFinished, AddressOf UpdateReturn
         If cUpdateManager.CheckForUpdates() Then MyRibbon.CheckingForUpdate = True
     End Sub
@@ -879,6 +881,7 @@ Public NotInheritable Class ThisAddIn
                     Dim t = olBox.Folders
                 Catch ex As System.Exception
                     MsgBox(String.Format(cLanguageManager.getRMValue("ERROR_FolderOpen", ""), f.Name))
+                    Exit Sub
                 End Try
                 explorer.CurrentFolder = olBox
                 cLogManager.LogOpenFolderEntry(f)
@@ -1011,13 +1014,14 @@ Public NotInheritable Class ThisAddIn
     Private Sub undoLastAction()
         If Not Undo Is Nothing Then
             If Undo.isComplete Then
+                Dim GotoFolderAfterMove As Boolean = My.MySettings.Default.GotoFolderAfterMove
                 Try
                     My.MySettings.Default.GotoFolderAfterMove = Undo.MoveBackToOriginalFolder
                     ' True keeps the folder from opening here, whatever GotoFolderAfterMove says.
                     MovetoCFolder(Undo.FolderFrom, Undo.Mails, True)
                     MyRibbon.undoActionDetails = Nothing
                     MyRibbon.Reload()
-                    My.MySettings.Default.GotoFolderAfterMove = False
+                    My.MySettings.Default.GotoFolderAfterMove = GotoFolderAfterMove
                 Catch ex As System.Exception
                     MsgBox(cLanguageManager.getRMValue("MsgBox_UndoNotPossible", ""), MsgBoxStyle.OkOnly, cLanguageManager.getRMValue("MsgBox_Title", ""))
                 End Try

@@ -71,28 +71,26 @@ Partial Public Class cConversationPredictionManager
                     cDebug.Debug("cConversationPredictionManager.GetConversationThreadWorker: Error getting conversation root items. Err: " + Err.Description)
                 End Try
                 If Not items Is Nothing Then
-                    For Each rootitem In items
-                        For Each objitem In items
+                    For Each objitem In items
 
-                            ' Checked inside the innermost loop so a new selection can stop a long
-                            ' thread without waiting for it to finish.
-                            If GetConversationThread.CancellationPending Then
-                                e.Cancel = True
-                                cDebug.Debug("cConversationPredictionManager.GetConversationThreadWorker 2: Stop requested")
-                                Exit Sub
-                            End If
+                        ' Checked inside the innermost loop so a new selection can stop a long
+                        ' thread without waiting for it to finish.
+                        If GetConversationThread.CancellationPending Then
+                            e.Cancel = True
+                            cDebug.Debug("cConversationPredictionManager.GetConversationThreadWorker 2: Stop requested")
+                            Exit Sub
+                        End If
 
-                            Dim conv As cConversationExtract = New cConversationExtract(objitem)
+                        Dim conv As cConversationExtract = New cConversationExtract(objitem)
 
-                            If Not conv Is Nothing _
-                                    AndAlso Not conv.ExtractError _
-                                    AndAlso Not conv.Parent Is Nothing Then
-                                ' The root item's folder is counted first, then its replies are
-                                ' walked depth-first.
-                                addCountConversation(CountConversationList, conv.Parent)
-                                GetConversationDetails(objitem, conv.Conversation, CountConversationList, e)
-                            End If
-                        Next
+                        If Not conv Is Nothing _
+                                AndAlso Not conv.ExtractError _
+                                AndAlso Not conv.Parent Is Nothing Then
+                            ' The root item's folder is counted first, then its replies are
+                            ' walked depth-first.
+                            addCountConversation(CountConversationList, conv.Parent)
+                            GetConversationDetails(objitem, conv.Conversation, CountConversationList, e)
+                        End If
                     Next
                 Else
                     Continue For
@@ -139,7 +137,7 @@ Partial Public Class cConversationPredictionManager
             'finished
             'raise an event to update UI
 
-            CountConversationList.OrderByDescending(Function(x) x.Count)
+            CountConversationList = New cPredictionResults(CountConversationList.OrderByDescending(Function(x) x.Count).ToList())
 
             ' Raised only for runs that were not cancelled. A cancelled run with nothing waiting
             ' reports nothing.

@@ -83,10 +83,10 @@ Public Class cFolderFilter
             Return 0
         End If
 
-        ' Split without arguments splits on whitespace; an empty word from doubled, leading or
-        ' trailing spaces has distance 0, equal to its length, and so takes the first branch
-        ' below.
-        Dim Searchwords() As String = searchStringShort.Split
+        ' An empty separator list splits on whitespace. Empty words from doubled, leading or
+        ' trailing spaces are dropped; they would have distance 0, equal to their length, and so
+        ' take the first branch below.
+        Dim Searchwords() As String = searchStringShort.Split(New Char() {}, StringSplitOptions.RemoveEmptyEntries)
         Dim tmp As Single
         Dim totalScore As Single = 0
 

@@ -186,7 +186,7 @@ Partial Public Class cFolderHandler
         foldersnew = P.LoadAllFoldersFromOutlook
         Try
             cSQLiteHandler.LoadExclusionsAndShortcuts(foldersnew)
-            SaveEverthingToDisk(foldersnew)
+            If foldersnew IsNot Nothing AndAlso foldersnew.Count > 0 Then SaveEverthingToDisk(foldersnew)
 
             If DontCount = False Then sw_notthreaded.Stop()
             If DontCount = False Then AddCounter(sw_notthreaded.ElapsedMilliseconds)
@@ -244,8 +244,7 @@ Partial Public Class cFolderHandler
             foldersnew = P.LoadAllFoldersFromOutlook
 
             cSQLiteHandler.LoadExclusionsAndShortcuts(foldersnew)
-            ThreadedFolderListReady = foldersnew
-            SaveEverthingToDisk(ThreadedFolderListReady)
+            If foldersnew IsNot Nothing AndAlso foldersnew.Count > 0 Then SaveEverthingToDisk(foldersnew)
 
             cLogManager.LogFolderRefreshedEntry(foldersnew, True)
         Catch

@@ -177,7 +177,7 @@ Public Class cLanguageManager
 		' resources.
 		Select Case strValue
 			Case "Ribbon_MoveMail"
-				eintrag = String.Format(getRMValue(strValue), arguments, forcedLanguage)
+				eintrag = String.Format(getRMValue(strValue, forcedLanguage), arguments)
 		End Select
 		Return eintrag
 	End Function

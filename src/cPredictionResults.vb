@@ -269,7 +269,7 @@ Public Class cPredictionResults
 
         Dim i As Integer = 0
         Dim ii As Integer = 0
-        Do
+        Do Until i > Count - 1
             If Item(i).IsCurrentFolder = False Then
                 ii = ii + 1
             End If
@@ -278,7 +278,7 @@ Public Class cPredictionResults
                 Exit Function
             End If
             i = i + 1
-        Loop Until i > Count - 1
+        Loop
         ReturnResultNo = Nothing
     End Function
 

@@ -186,7 +186,7 @@ Public Class cSQLiteKeywordsPredictionManager
                 End If
             End If
         Else
-            CountKeywordsPredictionList.OrderByDescending(Function(x) x.Count)
+            CountKeywordsPredictionList = New cPredictionResults(CountKeywordsPredictionList.OrderByDescending(Function(x) x.Count).ToList())
             ' Only a run that ended without cancellation gets here. Its list is sent with SQLite
             ' as the sender and the current ResultFor.
             RaiseEvent KeywordsPredictionListLoaded(CountKeywordsPredictionList, cPredictionResult.PredictionSender.SQLite, ResultFor)

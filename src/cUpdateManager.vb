@@ -69,7 +69,7 @@ Public Shared Event UpdateCheckFinished(ByVal result As UpdateCheckResult)
                 bytes_gotten += n
                 bytes_to_get -= n
             Loop
-            down_stream = New FileStream(update_file, FileMode.OpenOrCreate, FileAccess.Write)
+            down_stream = New FileStream(update_file, FileMode.Create, FileAccess.Write)
             down_stream.Write(my_buffer, 0, bytes_gotten)
 
         Catch ex As Exception

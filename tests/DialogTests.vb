@@ -128,6 +128,8 @@ Public Class DialogTests
             form.CheckBoxExact.Checked = False
             form.TextBoxChooseFolder.Text = "invoces"
             Assert.Equal("Invoices", Rows(form)(0))
+            form.TextBoxChooseFolder.Text = "archive  2025"
+            Assert.Equal({"Archive 2025"}, Rows(form))
             ' An empty search lists every folder again.
             form.TextBoxChooseFolder.Text = ""
             Assert.Equal(21, Rows(form).Length)
@@ -268,6 +270,10 @@ Public Class DialogTests
             Assert.False(moved.UnRead)
             Assert.Equal("Invoices", explorer.CurrentFolder.Name)
             Assert.Contains(String.Format(cLanguageManager.getRMValue("Log_MoveObject_Text"), "Team lunch on Friday", "Inbox", "Invoices"), From e In cLogManager.Log Select e.Text)
+            ' Undo takes the mail back and leaves the choice to go to the folder as it was.
+            Assert.True(AddInSession.Click(AddInSession.Explorer.Ribbon, "Undo"))
+            Assert.Same(Inbox(), moved.Parent)
+            Assert.True(Settings.GotoFolderAfterMove)
         Finally
             If moved IsNot Nothing Then moved.UnRead = True : moved.Move(Inbox())
             explorer.CurrentFolder = Inbox()

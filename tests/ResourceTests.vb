@@ -32,6 +32,9 @@ Public Class ResourceTests
         cLanguageManager.SystemLanguage = "FR"
         Assert.Equal("Options", TextIn("SYSTEM"))
         Assert.Equal(NotFound, cLanguageManager.getRMValue("No_Such_Key", ""))
+        ' A language forced for one text, with arguments for its placeholders.
+        Assert.Equal("Mail verschieben", cLanguageManager.getRMValue("Ribbon_MoveMail", {"2"}, "DE"))
+        Assert.Equal("Options", cLanguageManager.getRMValue("Ribbon_Options", ""))
     End Sub
 
     <Fact>

@@ -44,6 +44,32 @@ Public Class StoreTests
     End Sub
 
     <Fact>
+    Public Sub RefreshThatFindsNoFolderKeepsTheListInMemoryAndOnDisk()
+        Dim stores = cStoreHandler.AllStores()
+        Dim done As New Threading.ManualResetEventSlim
+        Dim handler As cFolderHandler.FolderListChangeEventHandler = Sub(n) If n = cFolderHandlerEnum.FolderListCouldNotInitialized Then done.Set()
+        AddHandler cFolderHandler.FolderListChange, handler
+        Try
+            ' Every store excluded, saved as the store form saves it: the background scan finds no folder.
+            For Each s In stores
+                s.Excluded = True
+                cSQLiteHandler.WriteStore(s, Nothing, False)
+            Next
+            cFolderHandler.UpdateFolderListInBackground()
+            AddInSession.WaitFor(Function() done.IsSet, 10)
+        Finally
+            RemoveHandler cFolderHandler.FolderListChange, handler
+            For Each s In stores
+                s.Excluded = False
+                cSQLiteHandler.WriteStore(s, Nothing, False)
+            Next
+        End Try
+        Assert.Equal(21, cFolderHandler.CurrentFolderList().Count)
+        Assert.Equal(21, cFolderHandler.LoadFromDisk().Count)
+        Assert.Equal(21, cFolderHandler.CurrentFolderList(True).Count)
+    End Sub
+
+    <Fact>
     Public Sub StoreExcludedInStoreFormStaysExcludedAfterReload()
         SetStoreIncluded("0002", False)
         Try
@@ -89,6 +115,15 @@ Public Class StoreTests
         Dim factor = Settings.ConversationPredictionFactor
         Assert.Equal({"Inbox " & 2 * factor & " True", "Budget " & factor & " False"},
                      From r In list Order By r.Count Descending Select r.Name & " " & r.Count & " " & r.IsCurrentFolder)
+        ' A conversation with two first mails, both in the Inbox: each is counted once.
+        Dim second = Mail(inbox, "Invoice 4712 for server hosting")
+        second.SetConversation("c3", Nothing)
+        Try
+            list = SelectAndWaitForConversation(Mail(inbox, "Invoice 4711 for server hosting"))
+        Finally
+            second.SetConversation("c5", Nothing)
+        End Try
+        Assert.Equal({"Inbox " & 2 * factor}, From r In list Select r.Name & " " & r.Count)
     End Sub
 
     <Fact>
