@@ -37,12 +37,29 @@ Friend NotInheritable Class AddInSession
     ''' <summary>Stops the add-in's repeating timers: the inspection timer, every 100 ms once a mail was opened
     ''' (the add-in keeps the mails it tracks), and the start-up timer, every 2 s until a mail is selected. Mono
     ''' aborts the timers' thread when a domain is unloaded or the run ends, and an abort that meets a tick being
-    ''' scheduled ends the run in an error and a hang instead of the results.</summary>
+    ''' scheduled ends the run in an error and a hang instead of the results. The start-up timer is made at the
+    ''' end of the add-in's start, so a start that has just loaded its folder list is waited for.</summary>
     Friend Shared Sub StopTimers(ByVal addIn As ThisAddIn)
         Const Fields = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim start = CType(GetType(ThisAddIn).GetProperty("StartupBackGroundWorker", Fields).GetValue(addIn), ComponentModel.BackgroundWorker)
+        WaitFor(Function() Not start.IsBusy)
         CType(GetType(ThisAddIn).GetProperty("inspection_timer", Fields).GetValue(addIn), Timers.Timer).Stop()
         CType(GetType(ThisAddIn).GetField("TimerForFirstItemSelected", Fields).GetValue(addIn), Timers.Timer)?.Stop()
     End Sub
+
+    ''' <summary>Mono's timers' thread sorts its list when it wakes after a timer was stopped or has run out, and an
+    ''' abort that meets this sort hangs the domain's unload (see StopTimers). At the unload a timer due at once,
+    ''' then two due after the unload and before the others, wake the thread three times; the last two wakes
+    ''' find nothing stopped, so the list is already sorted when the thread is aborted.</summary>
+    Shared Sub New()
+        AddHandler AppDomain.CurrentDomain.DomainUnload, Sub(sender, e)
+                                                             For Each due In {0, 5000, 4000}
+                                                                 mSettled.Add(New Threading.Timer(Sub(state) Return, Nothing, due, Threading.Timeout.Infinite))
+                                                                 Threading.Thread.Sleep(50)
+                                                             Next
+                                                         End Sub
+    End Sub
+    Private Shared ReadOnly mSettled As New List(Of Threading.Timer)
 
     ''' <summary>The host with the add-in started and its folder list loaded.</summary>
     Public Shared ReadOnly Property Host As AddInHost
