@@ -244,7 +244,6 @@ Partial Public Class cFolderHandler
             foldersnew = P.LoadAllFoldersFromOutlook
 
             cSQLiteHandler.LoadExclusionsAndShortcuts(foldersnew)
-            If foldersnew IsNot Nothing AndAlso foldersnew.Count > 0 Then SaveEverthingToDisk(foldersnew)
 
             cLogManager.LogFolderRefreshedEntry(foldersnew, True)
         Catch
@@ -255,6 +254,7 @@ Partial Public Class cFolderHandler
 
         If foldersnew IsNot Nothing AndAlso foldersnew.Count > 0 Then
             ThreadedFolderListReady = foldersnew
+            SaveEverthingToDisk(ThreadedFolderListReady)
             FolderListAvailable = True
             FolderRefreshRunning = False
             RaiseEvent FolderListChange(cFolderHandlerEnum.FolderListInitialized)
