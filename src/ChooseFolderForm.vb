@@ -19,9 +19,9 @@ Public Class ChooseFolderForm
     Private PanelRightStandardWidth = 184
     Private Const ColumnShortcutWidthFactor As Single = 0.1
     ''' <summary>
-    ''' 1000 / 2000 = 0.5 of the list client width.
+    ''' Half of the list client width.
     ''' </summary>
-    Private Const ColumnPathWidthFactor As Single = 1000 / 2000
+    Private Const ColumnPathWidthFactor As Single = 0.5
     ''' <summary>
     ''' Passed to every GetItemAtIndex call so row indices map to folders the same way the list was
     ''' filled. Organize mode lists excluded folders too.
@@ -48,17 +48,15 @@ Public Class ChooseFolderForm
     ''' </summary>
     Public Sub New(Optional ByVal mode As Integer = 0, Optional ByVal folders As cFolders = Nothing)
 
-        Dim rec As Rectangle
         ' This call is required by the designer.
         InitializeComponent()
 
         ' Add any initialization after the InitializeComponent() call.
 
 
-        rec = My.Settings.ChooseFolderFormBounds
         ' SettingInvalidInteger marks bounds that were never saved. Saved bounds are used only
         ' when they are visible on some screen; otherwise the designer's CenterParent applies.
-        If rec.X <> My.Settings.SettingInvalidInteger Then
+        If My.Settings.ChooseFolderFormBounds.X <> My.Settings.SettingInvalidInteger Then
             Dim handler As New cFormVisibilityHandler
 
             If handler.RectangleVisibleOnScreen(My.Settings.ChooseFolderFormBounds) = True Then
@@ -159,7 +157,7 @@ Public Class ChooseFolderForm
         ' Reading the list's Handle creates the window if needed, so the listener can subclass it.
         ' Mono's Control.FromHandle fails on a subclassed handle (the message loop then ends), and its
         ' list view scrolls without WM_HSCROLL/WM_VSCROLL, so there is no listener under Mono.
-        If Type.GetType("Mono.Runtime") Is Nothing Then sl = New MyScrollListener(Me.ListViewFolders)
+        If Type.GetType("Mono.Runtime") Is Nothing Then scrollListener = New MyScrollListener(Me.ListViewFolders)
         AddHandler ListViewFolders.ItemChecked, AddressOf ListViewFolders_ItemChecked
         InitiateResizeTimers()
 
@@ -258,9 +256,9 @@ Public Class ChooseFolderForm
         ' 240/60/300.
         If My.Settings.ChooseFolderColumnFolderWidth <> My.Settings.SettingInvalidInteger Then
             ColumnWidthChangingAllowed = False
-            Me.ColumnHeaderFolder.Width = IIf(Me.mMode >= 0, My.Settings.ChooseFolderColumnFolderWidth, Me.ListViewFolders.ClientSize.Width * 0.4F)
-            Me.ColumnHeaderShortcut.Width = IIf(Me.mMode >= 0, My.Settings.ChooseFolderColumnShortcutWidth, Me.ListViewFolders.ClientSize.Width * ColumnShortcutWidthFactor)
-            Me.ColumnHeaderPath.Width = IIf(Me.mMode >= 0, My.Settings.ChooseFolderColumnPathWidth, Me.ListViewFolders.ClientSize.Width * ColumnPathWidthFactor)
+            Me.ColumnHeaderFolder.Width = IIf(Me.mMode >= ChooseFolderFormMode.ModeSelectFolder, My.Settings.ChooseFolderColumnFolderWidth, Me.ListViewFolders.ClientSize.Width * 0.4F)
+            Me.ColumnHeaderShortcut.Width = IIf(Me.mMode >= ChooseFolderFormMode.ModeSelectFolder, My.Settings.ChooseFolderColumnShortcutWidth, Me.ListViewFolders.ClientSize.Width * ColumnShortcutWidthFactor)
+            Me.ColumnHeaderPath.Width = IIf(Me.mMode >= ChooseFolderFormMode.ModeSelectFolder, My.Settings.ChooseFolderColumnPathWidth, Me.ListViewFolders.ClientSize.Width * ColumnPathWidthFactor)
             ColumnWidthChangingAllowed = True
 
         End If
@@ -271,7 +269,7 @@ Public Class ChooseFolderForm
         My.Settings.ChooseFolderFormBounds = Me.Bounds
 
         ' Organize mode widths are proportional, so only the other modes persist column widths.
-        If mMode >= 0 Then
+        If mMode >= ChooseFolderFormMode.ModeSelectFolder Then
             My.Settings.ChooseFolderColumnFolderWidth = Me.ColumnHeaderFolder.Width
             My.Settings.ChooseFolderColumnPathWidth = Me.ColumnHeaderPath.Width
             My.Settings.ChooseFolderColumnShortcutWidth = Me.ColumnHeaderShortcut.Width
@@ -280,7 +278,7 @@ Public Class ChooseFolderForm
         My.Settings.Save()
     End Sub
 
-    Private WithEvents sl As MyScrollListener
+    Private WithEvents scrollListener As MyScrollListener
     ''' <summary>
     ''' Commits or cancels the in-place shortcut edit. It is also called directly on Enter, Escape,
     ''' scrolling, resizing, column resizing and outside clicks. Moving focus between the text box
@@ -320,7 +318,7 @@ Public Class ChooseFolderForm
             If folder Is Nothing = False Then
                 folder.Shortcut() = txt
                 If My.Settings.EnableFastShortcut Then folder.FastShortcut() = CheckBoxFastShortcut.Checked
-                cDebug.Debug("ShortcutForm.TextBoxShortcut_LostFocus: assign this shortcut to '" & folder.Name & "' FastShortcut = " & folder.FastShortcut)
+                cDebug.Debug("ChooseFolderForm.TextBoxShortcut_LostFocus: assign this shortcut to '" & folder.Name & "' FastShortcut = " & folder.FastShortcut)
                 ' Each committed edit is written to disk at once.
                 cFolderHandler.SaveFolderToDisk(folder)
             End If
@@ -336,12 +334,12 @@ Public Class ChooseFolderForm
     Private Sub MouseDownSetting(ByVal parentCtr As Control)
         Dim ctr As Control
         For Each ctr In parentCtr.Controls
-            AddHandler ctr.MouseDown, AddressOf ShortcutForm_MouseDown
+            AddHandler ctr.MouseDown, AddressOf Control_MouseDown
             MouseDownSetting(ctr)
         Next
     End Sub
 
-    Private Sub sl_MyScroll(sender As Object, e As System.EventArgs) Handles sl.Scrolled
+    Private Sub ScrollListener_Scrolled(sender As Object, e As System.EventArgs) Handles scrollListener.Scrolled
 
 
         ' Scrolling moves rows under the overlay editor, so the edit is committed first.
@@ -349,7 +347,7 @@ Public Class ChooseFolderForm
 
     End Sub
 
-    Private Sub ShortcutForm_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub Control_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
 
         ' A click outside the list and the editor controls commits the edit.
         If inEditMode = True And sender IsNot ListViewFolders And sender IsNot TextBoxShortcut And sender IsNot CheckBoxFastShortcut Then TextBoxShortcut_LostFocus(sender, e)
@@ -409,7 +407,7 @@ Public Class ChooseFolderForm
                 Dim ctl As TextBox = TextBoxShortcut
 
 
-                ' detect scroll bar
+                ' a row partly below the visible area is scrolled into view
                 If Me.ListViewFolders.Top + info.SubItem.Bounds.Top + info.Item.Bounds.Height > ListViewFolders.Top + ListViewFolders.ClientSize.Height Then
                     Try
                         ListViewFolders.TopItem = ListViewFolders.Items(ListViewFolders.TopItem.Index + 1)
@@ -488,11 +486,11 @@ Public Class ChooseFolderForm
     Private Sub TextBoxShortcut_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles TextBoxShortcut.KeyPress
 
         Select Case e.KeyChar
-            Case ChrW(13)
+            Case ChrW(Keys.Enter)
                 CancelEdit = False
                 e.Handled = True
                 TextBoxShortcut_LostFocus(sender, e)
-            Case ChrW(27)
+            Case ChrW(Keys.Escape)
                 CancelEdit = True
                 e.Handled = True
                 TextBoxShortcut_LostFocus(sender, e)
@@ -500,9 +498,9 @@ Public Class ChooseFolderForm
 
     End Sub
 
-    Private col(2) As Integer
+    Private columnWidthsAtResizeStart(2) As Integer
     Dim widthstart As Integer
-    Dim verh As Double
+    Dim widthRatio As Double
 
 #Region "Change Resize"
     Private Sub ListViewFolders_Resize(sender As Object, e As System.EventArgs) Handles ListViewFolders.Resize
@@ -518,7 +516,7 @@ Public Class ChooseFolderForm
         TextBoxShortcut_LostFocus(sender, e)
         widthstart = Me.ListViewFolders.ClientSize.Width
         For ix As Integer = 0 To 2
-            col(ix) = Me.ListViewFolders.Columns(ix).Width
+            columnWidthsAtResizeStart(ix) = Me.ListViewFolders.Columns(ix).Width
         Next
 
     End Sub
@@ -545,11 +543,11 @@ Public Class ChooseFolderForm
 
         If widthstart > 0 Then
 
-            verh = Me.ListViewFolders.ClientSize.Width / widthstart
-            cDebug.Debug(verh)
+            widthRatio = Me.ListViewFolders.ClientSize.Width / widthstart
+            cDebug.Debug(widthRatio)
 
             For ix As Integer = 0 To 2
-                Me.ListViewFolders.Columns(ix).Width = col(ix) * verh
+                Me.ListViewFolders.Columns(ix).Width = columnWidthsAtResizeStart(ix) * widthRatio
             Next
 
         Else
@@ -596,7 +594,7 @@ Public Class ChooseFolderForm
     Private Sub populateList(fo As cFolders)
 
         Dim folder As cFolder
-        Dim fo_array() As ListViewItem  ' This defines an array where the strings will be stored
+        Dim fo_array() As ListViewItem  ' Rows to add; trimmed to the number added after the loop
 
         Dim folderitem As ListViewItem
         Dim i As Integer
@@ -626,7 +624,7 @@ Public Class ChooseFolderForm
         i = 0
         For Each folder In fo
 
-            If mMode >= 0 Then
+            If mMode >= ChooseFolderFormMode.ModeSelectFolder Then
                 If folder.Filtered = False And folder.Excluded = False Then
                     folderitem = New ListViewItem(folder.Name.ToString)
                     folderitem.SubItems.Add(IIf(folder.Shortcut <> "", folder.Shortcut & IIf(My.Settings.EnableFastShortcut And folder.FastShortcut, " (" & cLanguageManager.getRMValue("ChooseFolder_CheckBoxFastShortcutText") & ")", ""), ""))
@@ -664,8 +662,7 @@ Public Class ChooseFolderForm
     ''' closes the dialog. Otherwise the matching row is highlighted and nothing is returned.
     ''' </summary>
     Private Function filterList(ByVal s As String) As cFolder
-        Dim fo As cFolders
-        Dim test As cFolder
+        Dim rowFolder As cFolder
         Dim ix As Integer
 
         Dim selecteditems As List(Of cFolder) = New List(Of cFolder)
@@ -680,30 +677,29 @@ Public Class ChooseFolderForm
 
         populateList(Me.Folders)
 
-        fo = Me.Folders
-        If fo Is Nothing Then Return Nothing
+        If Me.Folders Is Nothing Then Return Nothing
         For ix = 0 To Me.ListViewFolders.Items.Count - 1
-            test = Me.Folders.GetItemAtIndex(ix, cFolders.FilterApplied.NotFiltered, Me.ExclusionApplied)
+            rowFolder = Me.Folders.GetItemAtIndex(ix, cFolders.FilterApplied.NotFiltered, Me.ExclusionApplied)
 
             If selecteditems.Count > 0 Then
                 For Each selectedFolder As cFolder In selecteditems
-                    If test Is selectedFolder Then
+                    If rowFolder Is selectedFolder Then
                         Me.ListViewFolders.Items(ix).Selected = True
                     End If
                 Next
             End If
 
-            If s <> "" And test IsNot Nothing Then
-                If test.Shortcut() = s Then
+            If s <> "" And rowFolder IsNot Nothing Then
+                If rowFolder.Shortcut() = s Then
 
 
                     ' And binds tighter than Or, so this reads ((FastShortcut And
                     ' EnableFastShortcut) Or EnableFastShortcutForAllShortcuts) And not organize
                     ' mode. In organize mode a typed shortcut never closes the dialog.
-                    If (test.FastShortcut And My.Settings.EnableFastShortcut Or My.Settings.EnableFastShortcutForAllShortcuts) And mMode <> ChooseFolderFormMode.ModeOrganizeFolders Then
+                    If (rowFolder.FastShortcut And My.Settings.EnableFastShortcut Or My.Settings.EnableFastShortcutForAllShortcuts) And mMode <> ChooseFolderFormMode.ModeOrganizeFolders Then
                         ' using fast Shortcut or search in AppOptions
 
-                        Return test
+                        Return rowFolder
                     Else
                         ' Selecting the row raises SelectedIndexChanged before ShortcutChosen is
                         ' set below. That handler therefore does not reset the highlight colours
@@ -757,8 +753,8 @@ Public Class ChooseFolderForm
             Dim checks As Integer = 0
             Dim unchecks As Integer = 0
 
-            Dim excludecandidates As Integer = 0
-            Dim includecandidates As Integer = 0
+            Dim excludedChildren As Integer = 0
+            Dim includedChildren As Integer = 0
 
             For Each lvi As ListViewItem In Me.ListViewFolders.SelectedItems
                 If lvi.Checked Then
@@ -771,9 +767,9 @@ Public Class ChooseFolderForm
                 allchildren = Me.Folders.GetAllChildFolders(folder)
                 For Each child As cFolder In allchildren
                     If child.Excluded = True Then
-                        excludecandidates += 1
+                        excludedChildren += 1
                     Else
-                        includecandidates += 1
+                        includedChildren += 1
                     End If
                 Next
 
@@ -785,11 +781,11 @@ Public Class ChooseFolderForm
             ButtonOrganizeExclude.Enabled = unchecks > 0
             ButtonOrganizeExclude.Text = IIf(unchecks = 1, cLanguageManager.getRMValue("ChooseFolder_ButtonOrganizeExclude"), cLanguageManager.getRMValue("ChooseFolder_ButtonOrganizeExclude_Plural"))
 
-            ButtonOrganizeIncludeSubfolders.Enabled = excludecandidates > 0
-            ButtonOrganizeIncludeSubfolders.Text = IIf(excludecandidates = 1, cLanguageManager.getRMValue("ChooseFolder_ButtonOrganizeIncludeSubfolders"), cLanguageManager.getRMValue("ChooseFolder_ButtonOrganizeIncludeSubfolders_Plural"))
+            ButtonOrganizeIncludeSubfolders.Enabled = excludedChildren > 0
+            ButtonOrganizeIncludeSubfolders.Text = IIf(excludedChildren = 1, cLanguageManager.getRMValue("ChooseFolder_ButtonOrganizeIncludeSubfolders"), cLanguageManager.getRMValue("ChooseFolder_ButtonOrganizeIncludeSubfolders_Plural"))
 
-            ButtonOrganizeExcludeSubFolders.Enabled = includecandidates > 0
-            ButtonOrganizeExcludeSubFolders.Text = IIf(includecandidates = 1, cLanguageManager.getRMValue("ChooseFolder_ButtonOrganizeExcludeSubfolders"), cLanguageManager.getRMValue("ChooseFolder_ButtonOrganizeExcludeSubfolders_Plural"))
+            ButtonOrganizeExcludeSubFolders.Enabled = includedChildren > 0
+            ButtonOrganizeExcludeSubFolders.Text = IIf(includedChildren = 1, cLanguageManager.getRMValue("ChooseFolder_ButtonOrganizeExcludeSubfolders"), cLanguageManager.getRMValue("ChooseFolder_ButtonOrganizeExcludeSubfolders_Plural"))
 
         End If
 
@@ -802,7 +798,7 @@ Public Class ChooseFolderForm
     ''' </summary>
     Private Sub ListViewFolders_Enter(sender As System.Object, e As System.EventArgs) Handles ListViewFolders.Enter
 
-        Dim i As Integer = ListView_GetVisibleCount(Me.ListViewFolders.Handle)
+        Dim visibleRows As Integer = ListView_GetVisibleCount(Me.ListViewFolders.Handle)
 
         If mMode >= ChooseFolderFormMode.ModeSelectFolder Then
 
@@ -812,8 +808,8 @@ Public Class ChooseFolderForm
                     Me.ListViewFolders.Items(lvi.Index).Focused = True
 
                     Try
-                        If lvi.Index > Me.ListViewFolders.TopItem.Index + i Then
-                            Me.ListViewFolders.TopItem = Me.ListViewFolders.Items(Math.Max(0, lvi.Index - i + 1))
+                        If lvi.Index > Me.ListViewFolders.TopItem.Index + visibleRows Then
+                            Me.ListViewFolders.TopItem = Me.ListViewFolders.Items(Math.Max(0, lvi.Index - visibleRows + 1))
                         End If
                     Catch ex As Exception
 
@@ -1016,7 +1012,7 @@ ByVal lParam As Integer) As Integer
                 .ColumnHeaderShortcut.Width = ColumnShortcutWidthFactor * .ListViewFolders.ClientSize.Width
                 .ColumnHeaderFolder.Width -= ColumnShortcutWidthFactor * .ListViewFolders.ClientSize.Width
             Else
-                ' loeschen
+                ' hide the column
                 My.Settings.ChooseFolderFormShowShortcuts = True
                 .ColumnHeaderFolder.Width += .ColumnHeaderShortcut.Width
                 .ColumnHeaderShortcut.Width = 0
@@ -1035,10 +1031,10 @@ ByVal lParam As Integer) As Integer
             If .ColumnHeaderPath.Width = 0 Then
                 My.Settings.ChooseFolderFormShowFullPath = False
                 'full path enable
-                .ColumnHeaderPath.Width = 0.5F * .ListViewFolders.ClientSize.Width
-                .ColumnHeaderFolder.Width -= 0.5F * .ListViewFolders.ClientSize.Width
+                .ColumnHeaderPath.Width = ColumnPathWidthFactor * .ListViewFolders.ClientSize.Width
+                .ColumnHeaderFolder.Width -= ColumnPathWidthFactor * .ListViewFolders.ClientSize.Width
             Else
-                ' loeschen
+                ' hide the column
                 My.Settings.ChooseFolderFormShowFullPath = True
                 .ColumnHeaderFolder.Width += .ColumnHeaderPath.Width
                 .ColumnHeaderPath.Width = 0
@@ -1222,10 +1218,10 @@ ByVal lParam As Integer) As Integer
     ''' </summary>
     Private Sub TextBoxChooseFolder_TextChanged(sender As System.Object, e As System.EventArgs) Handles TextBoxChooseFolder.TextChanged
 
-        Dim cExact As cFolder = filterList(Me.TextBoxChooseFolder.Text)
+        Dim exactMatch As cFolder = filterList(Me.TextBoxChooseFolder.Text)
 
-        If cExact IsNot Nothing Then
-            RaiseEvent FolderChosen(cExact)
+        If exactMatch IsNot Nothing Then
+            RaiseEvent FolderChosen(exactMatch)
             Me.DialogResult = DialogResult.OK
         End If
 
@@ -1299,7 +1295,6 @@ ByVal lParam As Integer) As Integer
     Private Sub ListViewFolders_ItemChecked(sender As System.Object, e As System.Windows.Forms.ItemCheckedEventArgs)
         Dim fol As cFolder = Nothing
 
-        ' also possible with e.item.checked
         Try
             fol = Me.Folders.GetItemAtIndex(e.Item.Index, cFolders.FilterApplied.NotFiltered, Me.ExclusionApplied)
             If fol IsNot Nothing Then
