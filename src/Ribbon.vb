@@ -139,7 +139,7 @@ Public Class Ribbon
     ''' decides both whether Undo is enabled and which Undo tooltips are shown. The Boolean is
     ''' returned as Object.
     ''' </summary>
-    Private Function undoAction() As Object
+    Private Function undoAvailable() As Object
         If Not undoActionDetails Is Nothing Then
             If undoActionDetails.isComplete = True Then
                 Return True
@@ -264,7 +264,7 @@ Public Class Ribbon
             Case "OrganizeFolders"
                 Return FolderListAvailable
             Case "Undo"
-                Return undoAction()
+                Return undoAvailable()
             Case "MenuOptions"
                 Return True
             Case "Refresh"
@@ -483,7 +483,7 @@ Public Class Ribbon
                     ' first 10 characters plus "... ". A 16-character name such as
                     ' "ProjectsArchive2" becomes "ProjectsAr... ". A 12-character name is
                     ' shown whole, and a 13-character one is cut to 10. The 10 is written here
-                    ' and not taken from the constant, so changing the constant alone moves
+                    ' and not taken from MaxCharsForFolderSuggestion, so changing that alone moves
                     ' only the threshold. Every suggestion label below uses the same rule.
                     Return IIf(Len(ExplorerFolder1.Name) > MaxCharsForFolderSuggestion, Left(ExplorerFolder1.Name, 10) & MaxCharsForFolderSuggestionExtension, ExplorerFolder1.Name)
                 Else
@@ -608,11 +608,11 @@ Public Class Ribbon
     End Function
 
     ''' <summary>
-    ''' Despite its name, this text is used for screentips. enableLicenseFeaturesIntervall fills
+    ''' The text for screentips. enableLicenseFeaturesIntervall fills
     ''' the placeholder. Exactly 1 picks the singular text, and every other value, including 0,
     ''' the plural.
     ''' </summary>
-    Private Function getLicenseLimitationSupertip() As String
+    Private Function getLicenseLimitationScreentip() As String
         If enableLicenseFeaturesIntervall = 1 Then
             Return String.Format(cLanguageManager.getRMValue("Ribbon_Limitation_Screentip", ""), enableLicenseFeaturesIntervall)
         Else
@@ -631,7 +631,7 @@ Public Class Ribbon
                 If enableLicenseFeatures Then
                     Return cLanguageManager.getRMValue("Ribbon_GoToFolder_Screentip", "")
                 Else
-                    Return getLicenseLimitationSupertip()
+                    Return getLicenseLimitationScreentip()
                 End If
 
             Case "FolderMove"
@@ -644,7 +644,7 @@ Public Class Ribbon
                         Return cLanguageManager.getRMValue("Ribbon_MoveMail_Screentip_Plural", "")
                     End If
                 Else
-                    Return getLicenseLimitationSupertip()
+                    Return getLicenseLimitationScreentip()
                 End If
             Case "Folder1"
                 If enableLicenseFeatures Then
@@ -654,7 +654,7 @@ Public Class Ribbon
                         Return ""
                     End If
                 Else
-                    Return getLicenseLimitationSupertip()
+                    Return getLicenseLimitationScreentip()
                 End If
             Case "Folder2"
                 If enableLicenseFeatures Then
@@ -664,7 +664,7 @@ Public Class Ribbon
                         Return ""
                     End If
                 Else
-                    Return getLicenseLimitationSupertip()
+                    Return getLicenseLimitationScreentip()
                 End If
             Case "Folder3"
                 If enableLicenseFeatures Then
@@ -674,7 +674,7 @@ Public Class Ribbon
                         Return ""
                     End If
                 Else
-                    Return getLicenseLimitationSupertip()
+                    Return getLicenseLimitationScreentip()
                 End If
             Case "OrganizeFolders"
                 Return cLanguageManager.getRMValue("Ribbon_OrganizeFolders_Screentip", "")
@@ -682,7 +682,7 @@ Public Class Ribbon
             Case "Undo"
                 ' Reached only when undoActionDetails is set and complete. A count of exactly
                 ' 1 picks the singular text. Both texts name the folder the mails came from.
-                If undoAction() Then
+                If undoAvailable() Then
                     If undoActionDetails.count() = 1 Then
                         Return String.Format(cLanguageManager.getRMValue("Ribbon_Undo_Screentip", ""), undoActionDetails.FolderFrom.Name)
                     Else
@@ -715,7 +715,7 @@ Public Class Ribbon
                 If enableLicenseFeatures And FolderToFileAfterSending Is Nothing Then
                     Return cLanguageManager.getRMValue("Ribbon_FolderToFileAfterSending_Screentip", "")
                 ElseIf Not enableLicenseFeatures Then
-                    Return getLicenseLimitationSupertip()
+                    Return getLicenseLimitationScreentip()
                 Else
                     Return String.Format(cLanguageManager.getRMValue("Ribbon_FolderToFileAfterSending_Selected_Screentip", ""), FolderToFileAfterSending.Name)
                 End If
@@ -729,7 +729,7 @@ Public Class Ribbon
                         Return ""
                     End If
                 Else
-                    Return getLicenseLimitationSupertip()
+                    Return getLicenseLimitationScreentip()
                 End If
 
             Case "WriteMessageFolder2"
@@ -740,7 +740,7 @@ Public Class Ribbon
                         Return ""
                     End If
                 Else
-                    Return getLicenseLimitationSupertip()
+                    Return getLicenseLimitationScreentip()
                 End If
 
             Case "WriteMessageFolder3"
@@ -751,7 +751,7 @@ Public Class Ribbon
                         Return ""
                     End If
                 Else
-                    Return getLicenseLimitationSupertip()
+                    Return getLicenseLimitationScreentip()
                 End If
             Case "WriteMessageInlineFolder1"
                 If enableLicenseFeatures Then
@@ -761,7 +761,7 @@ Public Class Ribbon
                         Return ""
                     End If
                 Else
-                    Return getLicenseLimitationSupertip()
+                    Return getLicenseLimitationScreentip()
                 End If
 
             Case "WriteMessageInlineFolder2"
@@ -772,7 +772,7 @@ Public Class Ribbon
                         Return ""
                     End If
                 Else
-                    Return getLicenseLimitationSupertip()
+                    Return getLicenseLimitationScreentip()
                 End If
 
             Case "WriteMessageInlineFolder3"
@@ -783,14 +783,14 @@ Public Class Ribbon
                         Return ""
                     End If
                 Else
-                    Return getLicenseLimitationSupertip()
+                    Return getLicenseLimitationScreentip()
                 End If
 
             Case "ReadMessageMove"
                 If enableLicenseFeatures Then
                     Return cLanguageManager.getRMValue("Ribbon_MoveMail_Screentip_Read_Inspector", "")
                 Else
-                    Return getLicenseLimitationSupertip()
+                    Return getLicenseLimitationScreentip()
                 End If
             Case "ReadMessageFolder1"
                 If enableLicenseFeatures Then
@@ -800,7 +800,7 @@ Public Class Ribbon
                         Return ""
                     End If
                 Else
-                    Return getLicenseLimitationSupertip()
+                    Return getLicenseLimitationScreentip()
                 End If
             Case "ReadMessageFolder2"
                 If enableLicenseFeatures Then
@@ -810,7 +810,7 @@ Public Class Ribbon
                         Return ""
                     End If
                 Else
-                    Return getLicenseLimitationSupertip()
+                    Return getLicenseLimitationScreentip()
                 End If
             Case "ReadMessageFolder3"
                 If enableLicenseFeatures Then
@@ -820,7 +820,7 @@ Public Class Ribbon
                         Return ""
                     End If
                 Else
-                    Return getLicenseLimitationSupertip()
+                    Return getLicenseLimitationScreentip()
                 End If
             Case Else
                 Return ""
@@ -891,7 +891,7 @@ Public Class Ribbon
                 ' mails, str stays empty before the shortcut is added.
                 Dim c As Integer = 0
                 Dim str As String = ""
-                If undoAction() Then
+                If undoAvailable() Then
                     For Each obj In undoActionDetails.Mails
                         Try
                             If c <> 0 Then
@@ -1019,7 +1019,7 @@ Public Class Ribbon
     ''' <summary>
     ''' Raised once per click of a handled button, carrying which button it was.
     ''' </summary>
-    Friend Event RibbonButtonChosen(ByVal i As RibbonButtonClicked)
+    Friend Event RibbonButtonChosen(ByVal button As RibbonButtonClicked)
     ''' <summary>
     ''' Translates a clicked tag into one RibbonButtonChosen value. The handlers run before this
     ''' method returns. Tags that are not listed, such as MenuOptions and the group tags, raise

@@ -22,7 +22,7 @@ Public NotInheritable Class ThisAddIn
     Dim mDebug As Boolean = True
 
     Dim TimerForFirstItemSelected As Timers.Timer
-    Dim TimerForFirstItemSelected_Intervall = CObj(2000)
+    Dim TimerForFirstItemSelected_Intervall = 2000
     Dim RefreshingFolders As Boolean = False
     Private WithEvents StartupBackGroundWorker As New System.ComponentModel.BackgroundWorker
     Dim WithEvents inspection_timer As New Timers.Timer
@@ -190,18 +190,18 @@ Public NotInheritable Class ThisAddIn
                         current_inspector = Application.ActiveWindow()
                         cDebug.Debug("Inspector-Fenster gewechselt")
                         Try
-                            Dim mmi As Microsoft.Office.Interop.Outlook.MailItem = TryCast(current_inspector.CurrentItem, Microsoft.Office.Interop.Outlook.MailItem)
-                            If Not mmi Is Nothing Then
+                            Dim mail As Microsoft.Office.Interop.Outlook.MailItem = TryCast(current_inspector.CurrentItem, Microsoft.Office.Interop.Outlook.MailItem)
+                            If Not mail Is Nothing Then
                                 ' While this flag is set, the folder 1-3 shortcuts are ignored, so
                                 ' they cannot act on ribbon folders left over from the previous
                                 ' item.
                                 MyRibbon.FolderSuggestionRunning = True
                                 ' Sent separates a received mail opened for reading from a draft
                                 ' being composed.
-                                If mmi.Sent Then
-                                    cSelectionChangeHandler.NewInspectorRead(mmi)
+                                If mail.Sent Then
+                                    cSelectionChangeHandler.NewInspectorRead(mail)
                                 Else
-                                    cSelectionChangeHandler.NewInspectorWrite(mmi)
+                                    cSelectionChangeHandler.NewInspectorWrite(mail)
                                     ' For a draft, the ribbon is refreshed with the folder already
                                     ' chosen for filing after sending, if any.
                                     FolderRequested_MoveAfterSending()
@@ -322,9 +322,9 @@ Public NotInheritable Class ThisAddIn
         Return MyRibbon
     End Function
 
-    Private Sub OnRibbonButtonClicked(i As Integer)
+    Private Sub OnRibbonButtonClicked(button As Integer)
 
-        Select Case i
+        Select Case button
             Case Ribbon.RibbonButtonClicked.FolderSwitch
                 OpenCFolder(OpenChooseForm())
             Case Ribbon.RibbonButtonClicked.ElementMove
@@ -336,7 +336,7 @@ Public NotInheritable Class ThisAddIn
             Case Ribbon.RibbonButtonClicked.Folder3
                 OpenMoveForm(MyRibbon.ExplorerFolder3, True)
             Case Ribbon.RibbonButtonClicked.OrganizeFolders
-                OpenChooseForm(-1)
+                OpenChooseForm(ChooseFolderForm.ChooseFolderFormMode.ModeOrganizeFolders)
             Case Ribbon.RibbonButtonClicked.RefreshFolders
                 cFolderHandler.UpdateFolderListInBackground(True, False)
             Case Ribbon.RibbonButtonClicked.Undo
@@ -403,7 +403,7 @@ Public NotInheritable Class ThisAddIn
     ''' Only one modal form can be open at a time, and a second request returns Nothing. While
     ''' folders are being refreshed, the request is remembered in FormToBeOpened (1 for a count of
     ''' 0, 3 for any other count) and Nothing is returned. Callers pass 0 for go-to, the number of
-    ''' items for a move, -1 for settings and 9999999 for move-after-sending.
+    ''' items for a move, -1 for organizing folders and 9999999 for move-after-sending.
     ''' </summary>
     Private Function OpenChooseForm(Optional Count As Integer = 0) As cFolder
         If mDebug Then cDebug.Debug("OpenChooseForm.Start")
@@ -475,7 +475,7 @@ Public NotInheritable Class ThisAddIn
             ' A forced licence request while an options form exists only switches that form to the
             ' licence tab.
             If License_Forced And Not opf Is Nothing Then
-                opf.TabControlOptions.SelectedIndex = 5
+                opf.TabControlOptions.SelectedIndex = OptionsForm.Tab.TabLicense
                 Exit Sub
             End If
             opf = New OptionsForm(License_Forced)
@@ -579,7 +579,7 @@ Public NotInheritable Class ThisAddIn
     End Sub
 
     Private Sub OpenLicenseForm(Optional ByVal license_forced As Boolean = False)
-        OpenOptionsForm(5, license_forced)
+        OpenOptionsForm(OptionsForm.Tab.TabLicense, license_forced)
     End Sub
 
     ''' <summary>
@@ -609,7 +609,7 @@ Public NotInheritable Class ThisAddIn
     End Sub
 
     Private Sub OpenAboutForm()
-        OpenOptionsForm(6)
+        OpenOptionsForm(OptionsForm.Tab.TabAbout)
     End Sub
 
     Private Sub CurrentExplorer_InlineResponse() Handles CurrentExplorer.InlineResponse
@@ -695,7 +695,7 @@ Public NotInheritable Class ThisAddIn
         Dim entryidofmail = GetEntryIDEditItem(True)
         Dim selectedfolder As cFolder
         If folder Is Nothing Then
-            selectedfolder = OpenChooseForm(9999999) 'right folder to dispaly is not known is use only last folder slot
+            selectedfolder = OpenChooseForm(ChooseFolderForm.ChooseFolderFormMode.ModeChooseFolderAfterSending) 'right folder to dispaly is not known is use only last folder slot
         Else
             selectedfolder = folder
         End If
@@ -830,16 +830,16 @@ Public NotInheritable Class ThisAddIn
     ''' </summary>
     Private Sub ReadMessageMove(Optional ByRef inspector As Inspector = Nothing, Optional ByRef folder As cFolder = Nothing)
 
-        Dim i As Inspector
+        Dim insp As Inspector
         If inspector Is Nothing Then
-            i = Application.ActiveInspector()
+            insp = Application.ActiveInspector()
         Else
-            i = inspector
+            insp = inspector
         End If
 
 
-        If Not i Is Nothing Then
-            Dim itm As Object = i.CurrentItem
+        If Not insp Is Nothing Then
+            Dim itm As Object = insp.CurrentItem
 
             If Not itm Is Nothing Then
 
@@ -848,9 +848,9 @@ Public NotInheritable Class ThisAddIn
                 Dim objCol As New List(Of Object)
                 objCol.Add(itm)
 
-                If folder Is Nothing Then                                 'OpenMoveForm normal
+                If folder Is Nothing Then                                 'no folder given: pick one
                     MovetoCFolder(OpenChooseForm(1), objCol, False)
-                Else                     'OpenMoveForm direct via ExplorerFolder 1-3
+                Else                     'direct via ReadMessageFolder 1-3
                     MovetoCFolder(folder, objCol, False)
                 End If
 
@@ -916,7 +916,7 @@ Public NotInheritable Class ThisAddIn
 
             Dim inline As Integer = 0  'Variable to count the inline response emails
             Dim moved As Integer = 0  'Variable to count the mails really moved
-            Dim NewFolder As Object
+            Dim movedItem As Object
             Dim old_style As Boolean = (New cOfficeVersion(Me)).IsOutlook2010()
 
             'load outlook.objects
@@ -930,7 +930,7 @@ Public NotInheritable Class ThisAddIn
 
                     'loop thru lists of objects and range.move is not possible
                     For Each obj In objectlist
-                        'check if object is mitem, which we want to (also used in cLogManager.FindItemMoveLog(obj).parent)
+                        'check if object is an item class we handle (see validOutlookObjects)
                         If validOutlookObjects.Contains(obj.class) Then
                             Try
                                 'save the original folder as undo on movedobj
@@ -941,24 +941,23 @@ Public NotInheritable Class ThisAddIn
                                 ' skipped and counted for the message below.
                                 If old_style Or (Not old_style AndAlso Application.ActiveExplorer().ActiveInlineResponse Is Nothing) Then
                                     'Inline reply sind in Outlook 2007 und kleiner nicht verschiebbar
-                                    '0.9.6: in Outlook 2010 and 2013, moving back to the computer also the Agent MoveSent need to turn in this mail to be moved before sending
                                     'when an inline mails is about to be moved, a new regular mail item and window is opened and the ActiveInlineResponse item is not present or has another entryid.
                                     'by checking this condition when moving mails from a regular mail extracted from an inline local item (posteingang), the mail is again not moved
-                                    NewFolder = obj.move(olBox)
+                                    movedItem = obj.move(olBox)
                                     moved += 1
-                                    cLogManager.LogMoveObjectEntry(NewFolder, MovedObj.FolderFrom, folder)
-                                    cSQLiteHandler.writeMailMove(NewFolder, MovedObj.FolderFrom, folder, False, False)
-                                    If My.MySettings.Default.SettingMailMarkAsRead Then NewFolder.UnRead = Not My.MySettings.Default.SettingMailMarkAsRead
-                                    'save previous and new email id into the cUndoAction-Object
-                                    MovedObj.AddMail(NewFolder)
+                                    cLogManager.LogMoveObjectEntry(movedItem, MovedObj.FolderFrom, folder)
+                                    cSQLiteHandler.writeMailMove(movedItem, MovedObj.FolderFrom, folder, False, False)
+                                    If My.MySettings.Default.SettingMailMarkAsRead Then movedItem.UnRead = Not My.MySettings.Default.SettingMailMarkAsRead
+                                    'record the moved item in the cUndoAction object
+                                    MovedObj.AddMail(movedItem)
                                 ElseIf Not Application.ActiveExplorer().ActiveInlineResponse.EntryId = obj.entryid Then
-                                    NewFolder = obj.move(olBox)
+                                    movedItem = obj.move(olBox)
                                     moved += 1
-                                    cLogManager.LogMoveObjectEntry(NewFolder, MovedObj.FolderFrom, folder)
-                                    cSQLiteHandler.writeMailMove(NewFolder, MovedObj.FolderFrom, folder, False, False)
-                                    If My.MySettings.Default.SettingMailMarkAsRead Then NewFolder.UnRead = Not My.MySettings.Default.SettingMailMarkAsRead
-                                    'save previous and new email id into the cUndoAction-Object
-                                    MovedObj.AddMail(NewFolder)
+                                    cLogManager.LogMoveObjectEntry(movedItem, MovedObj.FolderFrom, folder)
+                                    cSQLiteHandler.writeMailMove(movedItem, MovedObj.FolderFrom, folder, False, False)
+                                    If My.MySettings.Default.SettingMailMarkAsRead Then movedItem.UnRead = Not My.MySettings.Default.SettingMailMarkAsRead
+                                    'record the moved item in the cUndoAction object
+                                    MovedObj.AddMail(movedItem)
                                 Else
                                     inline += 1
                                 End If
