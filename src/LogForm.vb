@@ -20,7 +20,6 @@ Public Class LogForm
             ' Entries other than Normal appear only in admin mode.
             If LogEntry.Type = cLog.cLogEntry.LogType.Normal Or My.Settings.AdminMode Then
                 litem = New ListViewItem(LogEntry.DateTime.ToString)
-                Dim litemSub As New ListViewItem.ListViewSubItem
                 litem.SubItems.Add(LogEntry.Text)
                 Me.ListViewLog.Items.Add(litem)
             End If
@@ -42,7 +41,7 @@ Public Class LogForm
         End If
     End Sub
 
-    Private Sub ChooseFolderForm_Deactivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Deactivate
+    Private Sub LogForm_Deactivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Deactivate
     End Sub
 
 
@@ -74,13 +73,13 @@ Public Class LogForm
 
     End Sub
 
-    Private Sub ListViewFolders_ColumnWidthChanging(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnWidthChangingEventArgs) Handles ListViewLog.ColumnWidthChanging
+    Private Sub ListViewLog_ColumnWidthChanging(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnWidthChangingEventArgs) Handles ListViewLog.ColumnWidthChanging
 
         ' Only the log column is locked; Form_Resize raises the flag before setting it. Dragging
         ' the date column refits the log column instead.
-        If e.ColumnIndex = 1 And Me.ColumnWidthChangingAllowed = False Then
+        If e.ColumnIndex = Me.ColumnHeaderLogEntry.Index And Me.ColumnWidthChangingAllowed = False Then
             e.Cancel = True
-        ElseIf e.ColumnIndex <> 1 Then
+        ElseIf e.ColumnIndex <> Me.ColumnHeaderLogEntry.Index Then
             Call Form_Resize(Nothing, Nothing)
         End If
 

@@ -172,12 +172,12 @@ Public Class OptionsForm
         ' combo is moved to sit 10 px to the right of the checkbox's current width.
         Me.ComboBoxRefreshMinutesChooser.Left = Me.CheckBoxRefreshMinutes.Left + Me.CheckBoxRefreshMinutes.Width + 10
 
-        Dim nr As Integer
+        Dim minutes As Integer
         ' SelectedItem holds the Integer from validIntervalls. With nothing selected, the setting
         ' falls back to StandardMinutesIntervall.
-        If Not Me.ComboBoxRefreshMinutesChooser.SelectedItem Is Nothing AndAlso Integer.TryParse(Me.ComboBoxRefreshMinutesChooser.SelectedItem.ToString, nr) Then
-            cDebug.Debug("OptionsForm: OptionRefreshMinutesIntervall is = " & nr)
-            My.Settings.SettingOptionRefreshMinutesIntervall = nr
+        If Not Me.ComboBoxRefreshMinutesChooser.SelectedItem Is Nothing AndAlso Integer.TryParse(Me.ComboBoxRefreshMinutesChooser.SelectedItem.ToString, minutes) Then
+            cDebug.Debug("OptionsForm: OptionRefreshMinutesIntervall is = " & minutes)
+            My.Settings.SettingOptionRefreshMinutesIntervall = minutes
         Else
             cDebug.Debug("OptionsForm: OptionRefreshMinutesIntervall is = StandardMinutesIntervall = " & StandardMinutesIntervall)
             My.Settings.SettingOptionRefreshMinutesIntervall = OptionsForm.StandardMinutesIntervall
@@ -533,14 +533,14 @@ Public Class OptionsForm
     '*                       Tab  Language                             *
     '*                                                                 *
     '*******************************************************************
-    Private lchanged As Boolean = False
+    Private mLanguageChanged As Boolean = False
     ''' <summary>
     ''' Lets the caller learn after closing that My.Settings.Language was changed. Texts on this
     ''' form are not reloaded here.
     ''' </summary>
     Public ReadOnly Property LanguageChanged() As Boolean
         Get
-            Return lchanged
+            Return mLanguageChanged
         End Get
     End Property
     Private Sub InitiateTabLanguange()
@@ -557,12 +557,12 @@ Public Class OptionsForm
         Next
 
     End Sub
-    Private Sub CheckBoxLanguage_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBoxLanguage.SelectedIndexChanged
-        Dim q As String = cLanguageManager.validLanguages(Me.ComboBoxLanguage.SelectedIndex)
+    Private Sub ComboBoxLanguage_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBoxLanguage.SelectedIndexChanged
+        Dim selectedLanguage As String = cLanguageManager.validLanguages(Me.ComboBoxLanguage.SelectedIndex)
         ' The flag is set only when the chosen code differs from the stored language.
-        If My.Settings.Language <> q Then
+        If My.Settings.Language <> selectedLanguage Then
             My.Settings.Language = cLanguageManager.validLanguages(Me.ComboBoxLanguage.SelectedIndex)
-            lchanged = True
+            mLanguageChanged = True
         End If
     End Sub
 

@@ -79,14 +79,14 @@ Public Class StoreForm
 
     Private Sub ListViewStores_ItemChecked(sender As Object, e As ItemCheckedEventArgs)
         Try
-            Dim number As Integer = 0
+            Dim checkedCount As Integer = 0
             For Each itm As ListViewItem In ListViewStores.Items
                 If itm.Checked Then
-                    number += 1
+                    checkedCount += 1
                 End If
             Next
 
-            If number = 0 Then
+            If checkedCount = 0 Then
                 MsgBox(cLanguageManager.getRMValue("Store_OneMailboxSelect", ""), MsgBoxStyle.Critical)
                 ' Re-checking raises ItemChecked again; with one item now checked it takes the
                 ' Else branch and stores the item as included.

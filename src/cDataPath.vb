@@ -29,7 +29,7 @@ Class cDataPath
 
             Catch ex As Exception
                 If Debug Then
-                    cDebug.Debug("cDataPath.SaveLoad.getFileFolder: " & _
+                    cDebug.Debug("cDataPath.getDataPath: " & _
                              "ERROR: " & Err.Number & " " & Err.Description)
                 End If
                 Return Nothing

@@ -18,17 +18,17 @@ Public Class cDebug
 
     Public Shared Sub DebugToFile(ByVal text As String)
         'Write the string to a file.
-        Dim CodeLocation As String = Environment.GetFolderPath(Environment.SpecialFolder.Desktop)
+        Dim desktopPath As String = Environment.GetFolderPath(Environment.SpecialFolder.Desktop)
 
         Try
             ' True means append, creating the file if it is missing. The writer is closed after
             ' each line.
-            Using file As System.IO.StreamWriter = New System.IO.StreamWriter(CodeLocation & "\" & Filename, True)
+            Using file As System.IO.StreamWriter = New System.IO.StreamWriter(desktopPath & "\" & Filename, True)
                 file.WriteLine(Format(Now, "yyyy-MM-dd HH:mm:ss") & " : " & text)
             End Using
         Catch ex As Exception
             ' Reported through Debug rather than this method, so a failing write cannot recurse.
-            Debug("Error writing to file " & CodeLocation & "\" & Filename)
+            Debug("Error writing to file " & desktopPath & "\" & Filename)
         End Try
 
     End Sub

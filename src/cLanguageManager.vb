@@ -91,7 +91,7 @@ Public Class cLanguageManager
 	End Property
 
 	''' <summary>
-	''' Remove a forced language and get back to the system prefered language
+	''' Remove a forced language and go back to the saved language setting
 	''' </summary>
 	Public Shared Sub RemoveForcedLanguage()
 		forcedLanguage = ""
@@ -134,7 +134,6 @@ Public Class cLanguageManager
 	Public Shared Function getRMValue(ByVal strValue As String, Optional ByRef forcedLanguage As String = "") As String
 		Dim eintrag As String = ""
 		Dim saveCurrentSettingLanguage As String = ""
-		Dim validForcedLanguageFlag As Boolean = True
 		'See if another language is forced if yes store the current setting and set language 
 		If forcedLanguage <> "" Then
 			' Switches the shared manager only for this call. The previous language is saved here

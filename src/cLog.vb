@@ -185,31 +185,31 @@ Public Class cLogManager
     End Sub
 
     Friend Shared Sub LogOpenFolderEntry(ByVal f As cFolder)
-        Dim NewEntry As New cLog.cLogEntry
-        NewEntry.Origin = cLanguageManager.getRMValue("Log_OpenFolder_Origin")
-        NewEntry.Type = cLog.cLogEntry.LogType.Normal
+        Dim entry As New cLog.cLogEntry
+        entry.Origin = cLanguageManager.getRMValue("Log_OpenFolder_Origin")
+        entry.Type = cLog.cLogEntry.LogType.Normal
         Try
-            NewEntry.Text = String.Format(cLanguageManager.getRMValue("Log_OpenFolder_Text"), f.Name)
+            entry.Text = String.Format(cLanguageManager.getRMValue("Log_OpenFolder_Text"), f.Name)
         Catch ex As Exception
-            NewEntry.Text = cLanguageManager.getRMValue("Log_Error")
+            entry.Text = cLanguageManager.getRMValue("Log_Error")
         End Try
-        Log.Add(NewEntry)
+        Log.Add(entry)
     End Sub
 
     Friend Shared Sub LogFolderRefreshedEntry(ByVal c As cFolders, ByVal inBackground As Boolean)
-        Dim NewEntry As New cLog.cLogEntry
-        NewEntry.Origin = cLanguageManager.getRMValue("Log_Refresh_Origin")
+        Dim entry As New cLog.cLogEntry
+        entry.Origin = cLanguageManager.getRMValue("Log_Refresh_Origin")
         ' Functional, so this entry reaches the saved file only in admin mode.
-        NewEntry.Type = cLog.cLogEntry.LogType.Functional
+        entry.Type = cLog.cLogEntry.LogType.Functional
 
         ' IIf evaluates both branches, and unlike the other entries a formatting failure here is
         ' not caught.
-        NewEntry.Text = String.Format(
+        entry.Text = String.Format(
             cLanguageManager.getRMValue("Log_Refresh_Text"),
             IIf(inBackground = True, cLanguageManager.getRMValue("Log_Refresh_Background"), ""),
             c.TimeToLoad,
             c.Count, c.CountShortcuts, c.CountExclusions)
-        Log.Add(NewEntry)
+        Log.Add(entry)
     End Sub
 
     Friend Shared Sub LogAdminEntry(ByVal text As String)
