@@ -100,7 +100,7 @@ End Class
 
 Public Class cPredictionResults
     Inherits List(Of cPredictionResult)
-    Private Const MinCount As Integer = 6 'Cesky trh: minimalni pocet v databazi
+    Private Const MinCount As Integer = 6 'a folder with at least this count is kept even when not above the average
 
     ''' <summary>
     ''' MyBase.AddRange copies items as they are, without merging duplicate folders or scaling
@@ -134,14 +134,14 @@ Public Class cPredictionResults
             Average = 0.0
             Exit Function
         End If
-        Dim vMean As Integer = 0
+        Dim vSum As Integer = 0
         For Each prediction As cPredictionResult In Me
-            vMean = vMean + prediction.Count
+            vSum = vSum + prediction.Count
         Next
 
-        If vMean > 0 Then
+        If vSum > 0 Then
             ' The sum is an Integer but / divides as floating point, so counts 3 and 4 give 3.5.
-            Average = vMean / Count
+            Average = vSum / Count
         Else
             Average = 0.0
         End If
@@ -242,7 +242,7 @@ Public Class cPredictionResults
 
         ' Starts at -1 because the index is raised before use; the Count = 0 exit above keeps
         ' Item(0) from being read on an empty list.
-        Dim i As Integer = -1 'hack
+        Dim i As Integer = -1
         Do
             i = i + 1
             If Not Item(i).IsCurrentFolder Then

@@ -17,7 +17,7 @@ Public Class cSQLiteKeywordsPredictionManager
     Private Shared ExcludedKeywords As cSQLiteKeywords = Nothing
     Private Shared current_count As Integer = 0
     Private Shared current_folder_id As String = ""
-    Private Shared current_share_id As String = ""
+    Private Shared current_store_id As String = ""
 
     Shared Sub New()
         ' Without this, CancelAsync throws InvalidOperationException and CancellationPending never
@@ -60,12 +60,12 @@ Public Class cSQLiteKeywordsPredictionManager
         ' The active explorer's folder decides whether the write pass runs. The read pass below
         ' overwrites these ids for each item.
         current_folder_id = parentAddin.Application.ActiveExplorer.CurrentFolder.EntryID
-        current_share_id = parentAddin.Application.ActiveExplorer.CurrentFolder.StoreID
+        current_store_id = parentAddin.Application.ActiveExplorer.CurrentFolder.StoreID
 
         Dim count_current = 0
 
-        '*********************** EXTRACT THE KEYWORDS AND WRITE THEM TO THE SQLITE DB IF IT IS A SHARED FOLDER ************************
-        If Not My.Settings.MoveMailPredictionExcludeStandardFolders Or (My.Settings.MoveMailPredictionExcludeStandardFolders And Not cSelectionChangeHandler.IsExcludedStandardFolder(current_folder_id, current_share_id)) Then
+        '*********************** EXTRACT THE KEYWORDS AND WRITE THEM TO THE SQLITE DB UNLESS IT IS AN EXCLUDED STANDARD FOLDER ************************
+        If Not My.Settings.MoveMailPredictionExcludeStandardFolders Or (My.Settings.MoveMailPredictionExcludeStandardFolders And Not cSelectionChangeHandler.IsExcludedStandardFolder(current_folder_id, current_store_id)) Then
             ' The write pass is skipped only when the exclude setting is on and the current folder
             ' is a standard folder.
             For Each item As Object In Selection
@@ -83,7 +83,7 @@ Public Class cSQLiteKeywordsPredictionManager
                 count_current = count_current + 1
             Next
         End If
-        '*********************** EXTRACT THE KEYWORDS AND WRITE THEM TO THE SQLITE DB IF IT IS A SHARED FOLDER FINISHED ************************
+        '*********************** EXTRACT THE KEYWORDS AND WRITE THEM TO THE SQLITE DB UNLESS IT IS AN EXCLUDED STANDARD FOLDER FINISHED ************************
 
         '*********************** COUNT THE KEYWORDS FROM ALL SELECTED OBJECTS ************************
         CountKeywordsPredictionList = New cPredictionResults(Nothing)
@@ -97,7 +97,7 @@ Public Class cSQLiteKeywordsPredictionManager
             Exit Sub
         End Try
 
-        Dim KeywordsPredictionCurrent As New cSQLiteKeywords
+        Dim KeywordsPredictionCurrent As cSQLiteKeywords
 
         count_current = 0
         For Each s As Object In Selection 'Read the keywords of all mark objects
@@ -114,10 +114,10 @@ Public Class cSQLiteKeywordsPredictionManager
                 ' The item's own folder and store ids go into each lookup. When Parent cannot be
                 ' read, both are passed as empty strings.
                 current_folder_id = s.parent.EntryID
-                current_share_id = s.parent.StoreID
+                current_store_id = s.parent.StoreID
             Catch ex As Exception
                 current_folder_id = ""
-                current_share_id = ""
+                current_store_id = ""
             End Try
 
             If Not KeywordsPredictionCurrent Is Nothing Then
@@ -129,13 +129,13 @@ Public Class cSQLiteKeywordsPredictionManager
                         ' Subject, sender and recipient keywords are each looked up with their own
                         ' factor setting, so they can be weighted differently. All results
                         ' accumulate in one list.
-                        CountKeywordsPredictionList.AddRange(cSQLiteHandler.ReadKeywords(KeywordsPredictionCurrent.SubjectKeywords, "", "", My.Settings.SQLiteSubjectKeywordsPredictionFactor, ExcludedKeywords, False, current_folder_id, current_share_id), 1)
+                        CountKeywordsPredictionList.AddRange(cSQLiteHandler.ReadKeywords(KeywordsPredictionCurrent.SubjectKeywords, "", "", My.Settings.SQLiteSubjectKeywordsPredictionFactor, ExcludedKeywords, False, current_folder_id, current_store_id), 1)
                     End If
                     If KeywordsPredictionCurrent.HasSenderKeywords Then
-                        CountKeywordsPredictionList.AddRange(cSQLiteHandler.ReadKeywords(KeywordsPredictionCurrent.SenderKeywords, "", "", My.Settings.SQLiteSenderKeywordsPredictionFactor, ExcludedKeywords, False, current_folder_id, current_share_id), 1)
+                        CountKeywordsPredictionList.AddRange(cSQLiteHandler.ReadKeywords(KeywordsPredictionCurrent.SenderKeywords, "", "", My.Settings.SQLiteSenderKeywordsPredictionFactor, ExcludedKeywords, False, current_folder_id, current_store_id), 1)
                     End If
                     If KeywordsPredictionCurrent.HasRepicipentKeywords Then
-                        CountKeywordsPredictionList.AddRange(cSQLiteHandler.ReadKeywords(KeywordsPredictionCurrent.RecipientKeywords, "", "", My.Settings.SQLiteRecipientKeywordsPredictionFactor, ExcludedKeywords, False, current_folder_id, current_share_id), 1)
+                        CountKeywordsPredictionList.AddRange(cSQLiteHandler.ReadKeywords(KeywordsPredictionCurrent.RecipientKeywords, "", "", My.Settings.SQLiteRecipientKeywordsPredictionFactor, ExcludedKeywords, False, current_folder_id, current_store_id), 1)
                     End If
                 End If
             End If

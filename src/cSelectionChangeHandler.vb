@@ -116,8 +116,8 @@ Public Class cSelectionChangeHandler
             theresult = False
             Return theresult
         End Try
-        Dim max_selection_change_entries As Integer
-        max_selection_change_entries = 0 'used for counter, because for-next return error
+        Dim collected_entry_count As Integer
+        collected_entry_count = 0 'used for counter, because for-next return error
         Try
             current_entry_ids = New List(Of String)
             'no use of a selection.count loop, because only selection.item(i) raises a ComException if the number is greater the number of items selected
@@ -125,9 +125,9 @@ Public Class cSelectionChangeHandler
                 ' With the limit on, collection stops after LimitMailPredictionObjectsCount
                 ' IDs. For example, a limit of 5 with 20 items selected compares only 5 IDs,
                 ' and a limit of 0 collects none.
-                If My.Settings.LimitMailPredictionObjects And max_selection_change_entries = My.Settings.LimitMailPredictionObjectsCount Then Exit For
+                If My.Settings.LimitMailPredictionObjects And collected_entry_count = My.Settings.LimitMailPredictionObjectsCount Then Exit For
                 current_entry_ids.Add(cOutlookItemExtractor.GetEntryID(myItem))
-                max_selection_change_entries += 1
+                collected_entry_count += 1
             Next
         Catch ex As Exception
             cDebug.Debug("cSelectionChangeHandler.SelectionHasChanged: error getting 'entryid' of all items. Err: " & Err.Description)
@@ -152,7 +152,7 @@ Public Class cSelectionChangeHandler
                 last_folder_id = current_folder_id
                 ' Reached only when count and folder are unchanged but a different number of
                 ' IDs was collected.
-                If current_entry_ids.Count <> last_entry_ids.Count Then 'because of the double-counting in SelChanged, might fail
+                If current_entry_ids.Count <> last_entry_ids.Count Then
                     last_entry_ids = current_entry_ids ' we have new list count in same folder - should not happen, as count should match items 
                     cDebug.Debug("cSelectionChangeHandler.SelectionHasChanged: THIS SHOULD NOT HAPPEN - function result should have been returned earlier - Selection changed from " & last_entry_ids.Count & " item(s) to " & current_entry_ids.Count & " items")
                     theresult = True
@@ -589,7 +589,7 @@ Public Class cSelectionChangeHandler
                 folder_switch_last_entry_id = folder_switch_current_entry_id
                 If Not cStoreHandler.StoreExcluded(folder_switch_current_store_id) Then
                     Dim new_folder As cFolder = cFolderHandler.GetFolderByID(folder_switch_current_entry_id, folder_switch_current_store_id)
-                    'GetFolderByID sets ID's to ID2 if not found 
+                    'GetFolderByID returns Nothing for a folder not in the loaded list
                     If new_folder Is Nothing And Not (fld Is Nothing) Then
                         If fld.DefaultItemType = Outlook.OlItemType.olMailItem Then
                             cDebug.Debug("cSelectionChangeHandler.Folder_Switch: new folder detected, will be written to database: Name = " & fld.Name)
@@ -599,7 +599,7 @@ Public Class cSelectionChangeHandler
                             cFolderHandler.SaveLastScan()
                         End If
                     ElseIf Not new_folder Is Nothing And Not fld Is Nothing Then
-                        ' test if name OR fullpath have changed
+                        ' test if the name has changed (the path is written with it)
                         If Not new_folder.Name = fld.Name Then
                             cDebug.Debug("cSelectionChangeHandler.Folder_Switch: folder name change detected, will be written to database: Name = " & fld.Name)
                             ' Uses the values read inside the Try rather than reading fld
