@@ -15,10 +15,8 @@ Public Class cFolderFilter
     ''' <remarks>
     ''' Compares two strings and calculates the Levenshtein Distance, doesn't calculate a distance for the whole base string,
     ''' but for N substrings with the lenght of the search string.
-    ''' <example>Calculate <paramref name="minimalLevenshteinDistance(s,t)">LevenshteinDistance("air conditioning filters","filter")</paramref>
-    ''' On basis of the <paramref name="LevenshteinDistance">standard algorith</paramref> it has a result of 16.
-    ''' It will be better to calculate the levenshtein distance between "filter" and "air conditioner" (12), "air conditioner fi" (3),
-    ''' "ir conditioning fil" (2), "r conditioning filt" (2) ... "ilters" (0)</example>
+    ''' <example>minimalLevenshteinDistance("filter", "air conditioning filters"): the standard distance of the two strings is 18.
+    ''' Here "filter" is compared with every 6-character window ("air co", "ir con", ... "filter", "ilters") and the smallest distance, 0, is returned.</example>
     ''' <para>Levenstein distance below 3 is mostly a match, as well if the distance is 50% or less of the lenght of the search string.</para>
     ''' </remarks>
     Public Shared Function minimalLevenshteinDistance(ByVal searchStringShort As String, ByVal BaseString As String) As Integer
@@ -87,24 +85,24 @@ Public Class cFolderFilter
         ' trailing spaces are dropped; they would have distance 0, equal to their length, and so
         ' take the first branch below.
         Dim Searchwords() As String = searchStringShort.Split(New Char() {}, StringSplitOptions.RemoveEmptyEntries)
-        Dim tmp As Single
+        Dim distance As Single
         Dim totalScore As Single = 0
 
         For Each word In Searchwords
-            tmp = minimalLevenshteinDistance(word, BaseString)
+            distance = minimalLevenshteinDistance(word, BaseString)
 
             ' A word whose best window must change every character counts as no match, and the
             ' whole result becomes 0, so every word has to match.
-            If tmp = word.Length Then
+            If distance = word.Length Then
                 totalScore = 0
                 Exit For
-            ElseIf tmp = 0 Then
+            ElseIf distance = 0 Then
                 'exact match scores 1 plus the share of the word in the base string
                 totalScore += 1 + word.Length / BaseString.Length
             Else
                 ' Partial match, e.g. a 6-letter word at distance 2 in a 24-character name adds
                 ' 4/24, about 0.17, while an exact match would add 1.25.
-                totalScore += (word.Length - tmp) / BaseString.Length
+                totalScore += (word.Length - distance) / BaseString.Length
             End If
 
         Next

@@ -53,22 +53,22 @@ Partial Public Class cFolderHandler
         ' returns False, a delayed background refresh has already been scheduled.
         Initialize = True
 
-        Dim mStoredFolders As cFolders
+        Dim storedFolders As cFolders
         Try
-            mStoredFolders = LoadFromDisk()
+            storedFolders = LoadFromDisk()
         Catch ex As Exception
-            mStoredFolders = Nothing
+            storedFolders = Nothing
             Initialize = False
         End Try
 
-        If mStoredFolders IsNot Nothing AndAlso mStoredFolders.Count > 0 Then
-            ThreadedFolderListReady = mStoredFolders
+        If storedFolders IsNot Nothing AndAlso storedFolders.Count > 0 Then
+            ThreadedFolderListReady = storedFolders
             FolderRefreshRunning = False
             LoadingFolderListFirstTime = False
             FolderListAvailable = True
             RaiseEvent FolderListChange(cFolderHandlerEnum.FolderListInitialized)
         Else
-            mStoredFolders = Nothing
+            storedFolders = Nothing
             Initialize = False
             FolderListAvailable = False
             LoadingFolderListFirstTime = False
@@ -89,7 +89,7 @@ Partial Public Class cFolderHandler
     Private Shared Sub AddCounter(ByVal TimeInMilliseconds As Long)
         mNumberOfUpdates += 1
         ' Running mean without storing every sample. With two earlier updates averaging 100 ms and
-        ' a new one of 161 ms, the result is (1*... no: (2*100 + 161) / 3 = 120.33, stored as 120
+        ' a new one of 161 ms, the result is (2*100 + 161) / 3 = 120.33, stored as 120
         ' because the Double is rounded into a Long.
         mAverageUpdateTime = ((mNumberOfUpdates - 1) * mAverageUpdateTime + TimeInMilliseconds) / mNumberOfUpdates
         mDurationOfLastUpdate = TimeInMilliseconds
@@ -225,7 +225,6 @@ Partial Public Class cFolderHandler
         ' The worker gets no argument, so the flag is kept in a shared field and read again when
         ' the worker completes. It must be set before RunWorkerAsync starts.
         If ThreadedDontCount = False Then sw_threaded.Restart()
-        Dim foldersnew As New cFolders
 
         ThreadedUpdateWorker.RunWorkerAsync()
     End Sub
@@ -377,8 +376,8 @@ Partial Public Class cFolderHandler
         Private cfolderstemp As cFolders
 
         Public Function LoadAllFoldersFromOutlook() As cFolders
-            Dim write2 As New System.Diagnostics.Stopwatch
-            write2.Start()
+            Dim loadStopwatch As New System.Diagnostics.Stopwatch
+            loadStopwatch.Start()
 
             Dim stores As List(Of cStore) = cStoreHandler.AllStores()
             ' Nothing means there were no stores at all. If every store is excluded, the result is
@@ -403,8 +402,8 @@ Partial Public Class cFolderHandler
                 cDebug.Debug("cFolderHandler.GetFolderProcedurev2.LoadAllFoldersFromOutlook: Err = " & Err.Description)
             End Try
 
-            write2.Stop()
-            cfolderstemp.TimeToLoad = write2.ElapsedMilliseconds
+            loadStopwatch.Stop()
+            cfolderstemp.TimeToLoad = loadStopwatch.ElapsedMilliseconds
 
             Return (cfolderstemp)
 
@@ -437,7 +436,7 @@ Partial Public Class cFolderHandler
             If StartFolder Is Nothing Or FolderList Is Nothing Then Exit Sub
 
             Dim foldertoadd As cFolder
-            Dim windowsclhild As Outlook.Folders
+            Dim subfolders As Outlook.Folders
             Dim currentfolder As Outlook.Folder
 
             Dim stopWatch As New Stopwatch
@@ -447,14 +446,14 @@ Partial Public Class cFolderHandler
             AddFolder(foldertoadd, FolderList, True)
 
             If recursive = True Then
-                windowsclhild = StartFolder.Folders
+                subfolders = StartFolder.Folders
 
-                If My.Settings.SettingOptionRefreshAfterChangingFolders = True Then AddListeners(windowsclhild)
+                If My.Settings.SettingOptionRefreshAfterChangingFolders = True Then AddListeners(subfolders)
 
 
                 ' Only mail folders are followed into their subfolders. An error on one child is
                 ' logged and skipped, so the remaining siblings are still loaded.
-                For Each currentfolder In windowsclhild
+                For Each currentfolder In subfolders
                     Try
                         If currentfolder.DefaultItemType = Outlook.OlItemType.olMailItem Then
                             LoadFolders(currentfolder, FolderList, level + 1, recursive)

@@ -20,9 +20,7 @@ Public Class cFolders
     End Property
     Friend ReadOnly Property Created As Date?
         Get
-            Dim d As Date?
-            d = mCreated
-            Return d
+            Return mCreated
         End Get
     End Property
     Friend Property TimeToLoad As Integer
@@ -59,7 +57,7 @@ Public Class cFolders
     Friend Function CountShortcuts() As Integer
         CountShortcuts = 0
         For Each f As Folders_V1.cFolder In Me
-            If Not f.Shortcut = "" Then CountShortcuts += 1
+            If Not f.Shortcut = cFolder.ShortcutEmpty Then CountShortcuts += 1
         Next
     End Function
     Friend Function CountExclusions() As Integer
@@ -70,19 +68,19 @@ Public Class cFolders
     End Function
     Friend Function GetAllChildFolders(f As cFolder) As List(Of cFolder)
         If f Is Nothing Then Return New List(Of cFolder)
-        Dim Ids As New List(Of cFolder)
+        Dim descendants As New List(Of cFolder)
         For Each ff As cFolder In Me
             If ff.ParentFolderEntryID = f.EntryID Then
-                recursive(ff, Ids)
+                AddWithDescendants(ff, descendants)
             End If
         Next
-        Return Ids
+        Return descendants
     End Function
-    Private Sub recursive(ByVal f As cFolder, l As List(Of cFolder))
+    Private Sub AddWithDescendants(ByVal f As cFolder, l As List(Of cFolder))
         l.Add(f)
         For Each ff As cFolder In Me
             If ff.ParentFolderEntryID = f.EntryID Then
-                recursive(ff, l)
+                AddWithDescendants(ff, l)
             End If
         Next
     End Sub
@@ -146,7 +144,7 @@ Public Class cFolders
             Else
                 f.Filtered = True   'basic setting
                 f.Ranking = 0
-                If f.Shortcut <> String.Empty Then  'der limex hat ein Problem: er kann keine leeren strings vergleichen, alle werden als Übereinstimmend angesehen!
+                If f.Shortcut <> cFolder.ShortcutEmpty Then  'empty shortcuts are left out of the comparison
                     If LCase(f.Shortcut) = FilterString Then
                         f.Filtered = False
                         f.Ranking = 10000
@@ -218,7 +216,7 @@ Public Class cFolders
     End Sub
     Friend Sub removeAllShortcuts()
         For Each f As cFolder In Me
-            f.Shortcut = ""
+            f.Shortcut = cFolder.ShortcutEmpty
         Next
     End Sub
     Friend Function setShortcutForID(id As String, s As String)

@@ -13,7 +13,7 @@ Public Class cFormVisibilityHandler
 	Dim min_height_on_screen As Integer = 100
 
 	''' <summary>
-	''' Check that a rectangle is fully visible on one of the screens. In this model it does not matter if it is visible on two screens
+	''' Check that at least min_width_on_screen x min_height_on_screen pixels of a rectangle are visible on one of the screens. Parts on other screens do not add up
 	''' </summary>
 	''' <remarks>Usually used if a form is expected to open on a specific screen</remarks>
 	Public Function RectangleVisibleOnScreen(ByVal rectangle As Rectangle) As Boolean

@@ -19,7 +19,7 @@ Partial Public Class cOfficeVersion
 
         ' The first two characters of the version string, e.g. "14.0.0..." gives "14", while
         ' single-digit majors keep the dot, as in "9.".
-        Select Case Left(ParentAddin.Application.Version.ToString(), 2)
+        Select Case Left(ParentAddin.Application.Version, 2)
 
             Case "7."
                 version = "95"

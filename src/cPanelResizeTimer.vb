@@ -7,8 +7,8 @@ Public Class cPanelResizeTimer
 
     Private mPanel As Panel
     Private mTimerInterval As Integer = 20
-    Private mResizeIntervall As Integer = 0
-    Private mResizeIntervallStep As Integer = 5
+    Private mResizeStep As Integer = 0
+    Private mResizeStepSize As Integer = 5
     ''' <summary>
     ''' A target of -1 means "not set"; the setters keep at most one of width and height set at a
     ''' time.
@@ -67,9 +67,9 @@ Public Class cPanelResizeTimer
         mDistance = target_height - mPanel.Height
 
         If mDistance < 0 Then
-            mResizeIntervall = -mResizeIntervallStep
+            mResizeStep = -mResizeStepSize
         Else
-            mResizeIntervall = mResizeIntervallStep
+            mResizeStep = mResizeStepSize
         End If
 
         Interval = mTimerInterval
@@ -88,9 +88,9 @@ Public Class cPanelResizeTimer
         mDistance = target_width - mPanel.Width
 
         If mDistance < 0 Then
-            mResizeIntervall = -mResizeIntervallStep * 2
+            mResizeStep = -mResizeStepSize * 2
         Else
-            mResizeIntervall = mResizeIntervallStep * 2
+            mResizeStep = mResizeStepSize * 2
         End If
 
         ' Width moves twice as far at half the interval: 10 px every 10 ms against 5 px every 20
@@ -112,7 +112,7 @@ Public Class cPanelResizeTimer
     End Function
 
     Protected Overrides Sub OnTick(e As EventArgs)
-        If ((mTargetHeigth = -1) And (mTargetWidth = -1)) Or (mResizeIntervall = 0) Then
+        If ((mTargetHeigth = -1) And (mTargetWidth = -1)) Or (mResizeStep = 0) Then
             Me.Stop()
             RaiseEvent ResizeFinished()
             Exit Sub
@@ -121,12 +121,12 @@ Public Class cPanelResizeTimer
         If (mTargetHeigth >= 0) And (mTargetWidth = -1) Then
             If mPanel.Height <> mTargetHeigth Then
                 Dim newHeigth As Integer = mPanel.Height
-                newHeigth = newHeigth + (mResizeIntervall * mSpeed)
+                newHeigth = newHeigth + (mResizeStep * mSpeed)
                 ' And binds tighter than Or, so this reads as two direction-specific tests;
                 ' clamping makes the last step land exactly on the target, e.g. 38 + 10 toward 40
                 ' becomes 40, and otherwise the panel would overshoot and the inequality test
                 ' would never end the animation.
-                If (mResizeIntervall < 0) And (newHeigth < mTargetHeigth) Or (mResizeIntervall >= 0) And (newHeigth > mTargetHeigth) Then
+                If (mResizeStep < 0) And (newHeigth < mTargetHeigth) Or (mResizeStep >= 0) And (newHeigth > mTargetHeigth) Then
                     newHeigth = mTargetHeigth
                 End If
                 mPanel.Height = newHeigth
@@ -139,8 +139,8 @@ Public Class cPanelResizeTimer
         ElseIf (mTargetHeigth = -1) And (mTargetWidth >= 0) Then
             If mPanel.Width <> mTargetWidth Then
                 Dim newWidth As Integer = mPanel.Width
-                newWidth = newWidth + (mResizeIntervall * mSpeed)
-                If (mResizeIntervall < 0) And (newWidth < mTargetWidth) Or (mResizeIntervall >= 0) And (newWidth > mTargetWidth) Then
+                newWidth = newWidth + (mResizeStep * mSpeed)
+                If (mResizeStep < 0) And (newWidth < mTargetWidth) Or (mResizeStep >= 0) And (newWidth > mTargetWidth) Then
                     newWidth = mTargetWidth
                 End If
                 mPanel.Width = newWidth

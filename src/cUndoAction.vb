@@ -12,11 +12,11 @@ Public Class cUndoAction
         mMails = New List(Of Object)
     End Sub
 
-    Public Sub New(fromID As cFolder, toID As cFolder, m As List(Of Object))
+    Public Sub New(folderFrom As cFolder, folderTo As cFolder, mails As List(Of Object))
         ' The caller's list is kept as the same reference, so later changes to it show up here.
-        mMails = m
-        mFolderFrom = fromID
-        mFolderTo = toID
+        mMails = mails
+        mFolderFrom = folderFrom
+        mFolderTo = folderTo
         mCreated = Now
         mMoveBack = False
     End Sub

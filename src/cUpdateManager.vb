@@ -54,7 +54,7 @@ Public Shared Event UpdateCheckFinished(ByVal result As UpdateCheckResult)
 
         Try
             'get update file
-            Dim my_request As HttpWebRequest = DirectCast(HttpWebRequest.Create(link_to_check.ToString), HttpWebRequest)
+            Dim my_request As HttpWebRequest = DirectCast(HttpWebRequest.Create(link_to_check), HttpWebRequest)
             Dim my_response As HttpWebResponse = DirectCast(my_request.GetResponse, HttpWebResponse)
             up_stream = my_response.GetResponseStream
             ' Upper bound 100000 gives 100001 bytes; only that many are read and saved.
