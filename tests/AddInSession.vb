@@ -40,11 +40,11 @@ Friend NotInheritable Class AddInSession
     ''' scheduled ends the run in an error and a hang instead of the results. The start-up timer is made at the
     ''' end of the add-in's start, so a start that has just loaded its folder list is waited for.</summary>
     Friend Shared Sub StopTimers(ByVal addIn As ThisAddIn)
-        Const Fields = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-        Dim start = CType(GetType(ThisAddIn).GetProperty("StartupBackGroundWorker", Fields).GetValue(addIn), ComponentModel.BackgroundWorker)
+        Const NonPublicInstance = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim start = CType(GetType(ThisAddIn).GetProperty("StartupBackGroundWorker", NonPublicInstance).GetValue(addIn), ComponentModel.BackgroundWorker)
         WaitFor(Function() Not start.IsBusy)
-        CType(GetType(ThisAddIn).GetProperty("inspection_timer", Fields).GetValue(addIn), Timers.Timer).Stop()
-        CType(GetType(ThisAddIn).GetField("TimerForFirstItemSelected", Fields).GetValue(addIn), Timers.Timer)?.Stop()
+        CType(GetType(ThisAddIn).GetProperty("inspection_timer", NonPublicInstance).GetValue(addIn), Timers.Timer).Stop()
+        CType(GetType(ThisAddIn).GetField("TimerForFirstItemSelected", NonPublicInstance).GetValue(addIn), Timers.Timer)?.Stop()
     End Sub
 
     ''' <summary>Mono's timers' thread sorts its list when it wakes after a timer was stopped or has run out, and an

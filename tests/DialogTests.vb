@@ -1,7 +1,7 @@
 Imports Folders_V1
 Imports System.Reflection
 
-' Issue: the folder picker, Options, Stores and Log, each opened and used as a user does. Keys go
+' The folder picker, Options, Stores and Log, each opened and used as a user does. Keys go
 ' through the control's message handling (key down, then the character Enter and Esc type); modal
 ' dialogs are answered from a timer.
 <Collection("AddIn")>
@@ -66,7 +66,7 @@ Public Class DialogTests
         If failure IsNot Nothing Then Throw failure
     End Sub
 
-    Private Shared Function Picker(Optional mode As Integer = 0) As ChooseFolderForm
+    Private Shared Function Picker(Optional mode As Integer = ChooseFolderForm.ChooseFolderFormMode.ModeSelectFolder) As ChooseFolderForm
         Dim form As New ChooseFolderForm(mode, cFolderHandler.CurrentFolderList())
         form.Show()
         Return form
@@ -328,7 +328,7 @@ Public Class DialogTests
         Try
             AddInSession.WaitFor(Function() cFolderHandler.CurrentFolderList().Exists(Function(f) f.Name = "Taxes"))
         Finally
-            CType(finance.Folders("Taxes"), Outlook.MAPIFolder).Delete()
+            finance.Folders("Taxes").Delete()
         End Try
         AddInSession.WaitFor(Function() Not cFolderHandler.CurrentFolderList().Exists(Function(f) f.Name = "Taxes"))
     End Sub

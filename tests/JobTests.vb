@@ -29,8 +29,8 @@ Public Class JobTests
         App.Activate(App.ActiveExplorer())
         App.ActiveExplorer().CurrentFolder = Folder("Inbox")
         AddInSession.Settings.Reload()
-        Dim g = AddInSession.Settings
-        MyRibbon.ShortcutGoto.Change(g.ShortcutGotoCtrl, g.ShortcutGotoAlt, g.ShortcutGotoShift, g.ShortcutGotoKey, g.ShortcutGotoActive)
+        Dim settings = AddInSession.Settings
+        MyRibbon.ShortcutGoto.Change(settings.ShortcutGotoCtrl, settings.ShortcutGotoAlt, settings.ShortcutGotoShift, settings.ShortcutGotoKey, settings.ShortcutGotoActive)
         AddInSession.WaitFor(Function() Not MyRibbon.FolderSuggestionRunning)
     End Sub
 
@@ -307,10 +307,10 @@ Public Class JobTests
     <Theory>
     <InlineData("OrganizeFolders", "ChooseFolderForm", -1)>
     <InlineData("Stores", "StoreForm", -1)>
-    <InlineData("Options", "OptionsForm", 0)>
+    <InlineData("Options", "OptionsForm", CInt(OptionsForm.Tab.TabOptions))>
     <InlineData("Log", "LogForm", -1)>
-    <InlineData("License", "OptionsForm", 5)>
-    <InlineData("About", "OptionsForm", 6)>
+    <InlineData("License", "OptionsForm", CInt(OptionsForm.Tab.TabLicense))>
+    <InlineData("About", "OptionsForm", CInt(OptionsForm.Tab.TabAbout))>
     <InlineData("Update", "MessageBoxForm", -1)>
     Public Sub DialogButtonOpensItsDialog(tag As String, form As String, tab As Integer)
         Dim opened As Form = Nothing

@@ -1,6 +1,6 @@
 Imports Folders_V1
 
-' Issue 7: the licence trial. Every test begins behind the trial, with no key or an invalid one
+' The licence trial. Every test begins behind the trial, with no key or an invalid one
 ' (no valid key exists anywhere), and removes the licence file again so the next start is fresh.
 Public Class LicenseTests
     Implements IDisposable

@@ -1,6 +1,6 @@
 Imports Folders_V1
 
-' Issue 4: the SQLite data layer, through the folder handler and the keyword suggestions.
+' The SQLite data layer, through the folder handler and the keyword suggestions.
 <Collection("AddIn")>
 Public Class SQLiteTests
     Implements IDisposable
@@ -67,7 +67,7 @@ Public Class SQLiteTests
         Dim done As New Threading.ManualResetEventSlim
         Dim handler As cFolderHandler.FolderListChangeEventHandler = Sub(n) If n = cFolderHandlerEnum.FolderListInitialized Then done.Set()
         Try
-            ' As the options form keeps a shortcut and the exclusion form keeps an exclusion.
+            ' As the folder picker keeps a shortcut and, when organizing folders, an exclusion.
             invoices.Shortcut = "inv"
             invoices.FastShortcut = True
             cFolderHandler.SaveFolderToDisk(invoices)

@@ -1,7 +1,6 @@
-Imports System.Configuration
 Imports System.Reflection
 
-' Issue 6: the keyboard shortcuts. Key presses go through the collection's message filter as the
+' The keyboard shortcuts. Key presses go through the collection's message filter as the
 ' host's message loop would pass them; typing goes through the text box's OnKeyDown.
 Public Class ShortcutTests
     Private Const WM_KEYDOWN As Integer = &H100
@@ -59,7 +58,7 @@ Public Class ShortcutTests
 
     <Fact>
     Public Sub CombinationTypedInOptionsChangesTheSavedShortcut()
-        Dim settings = DirectCast(GetType(Folders_V1.OptionsForm).Assembly.GetType("Folders_V1.My.MySettings").GetProperty("Default").GetValue(Nothing), ApplicationSettingsBase)
+        Dim settings = Folders_V1.My.MySettings.Default
         Dim shortcuts As New Folders_V1.cAppShortcutsv2
         Dim form As New Folders_V1.OptionsForm
         ' The same fields ThisAddIn.OpenOptionsForm fills before it shows the form.

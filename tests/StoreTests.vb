@@ -1,6 +1,6 @@
 Imports Folders_V1
 
-' Issue 5: the stores, the folder scan over them, and the suggestions by conversation.
+' The stores, the folder scan over them, and the suggestions by conversation.
 <Collection("AddIn")>
 Public Class StoreTests
     Implements IDisposable

@@ -1,7 +1,7 @@
 Imports System.Net
 Imports Folders_V1
 
-' Issue 8: the update check against a page served on 127.0.0.1 from the test's own folder. The
+' The update check against a page served on 127.0.0.1 from the test's own folder. The
 ' check link is fixed in My.Resources.General, so the test serves on that link's port.
 Public Class UpdateTests
 

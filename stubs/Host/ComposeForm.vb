@@ -1,7 +1,6 @@
 ' Stand-in for Outlook's inspector window on a new mail or a reply draft: recipient, subject and Send under
 ' the compose ribbon; or, inline, the same fields inside the explorer, without an inspector or a ribbon of its
 ' own. Opening it on no mail creates one; Send raises ItemSend and files the sent copy.
-Imports System.Collections
 Imports System.Drawing
 Imports System.Linq
 Imports System.Windows.Forms
@@ -21,7 +20,7 @@ Public Class ComposeForm
     Public Sub New(ByVal host As AddInHost, Optional ByVal mail As Outlook.MailItem = Nothing, Optional ByVal inline As Boolean = False)
         mHost = host
         mMail = If(mail, host.Application.CreateMail())
-        ToBox.Text = String.Join("; ", CType(mMail.Recipients(), IEnumerable).Cast(Of Outlook.Recipient)().Select(Function(r) r.Address))
+        ToBox.Text = String.Join("; ", mMail.Recipients().Cast(Of Outlook.Recipient)().Select(Function(r) r.Address))
         SubjectBox.Text = mMail.Subject
         If Not inline Then mInspector = host.Application.Inspectors.Add(mMail)
         Text = If(mail Is Nothing, "New mail", mMail.Subject)

@@ -155,11 +155,6 @@ Namespace Microsoft.Office.Interop.Outlook
         Friend Sub New(ByVal session As [NameSpace])
             mSession = session
         End Sub
-        Public ReadOnly Property Count As Integer
-            Get
-                Return mList.Count
-            End Get
-        End Property
         Default Public ReadOnly Property Item(ByVal index As Integer) As Store
             Get
                 Return mList(index - 1)
@@ -375,11 +370,6 @@ Namespace Microsoft.Office.Interop.Outlook
         Public ReadOnly Property Count As Integer
             Get
                 Return mList.Count
-            End Get
-        End Property
-        Default Public ReadOnly Property Item(ByVal index As Integer) As Object
-            Get
-                Return mList(index - 1)
             End Get
         End Property
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
