@@ -110,12 +110,11 @@ Friend NotInheritable Class AddInSession
 
     ''' <summary>Takes the shortcuts and exclusions that a test set off all folders, in the list and on disk.</summary>
     Friend Shared Sub ClearFolderMarks()
-        For Each f In cFolderHandler.CurrentFolderList()
-            f.Shortcut = ""
-            f.FastShortcut = False
-            f.Excluded = False
-        Next
-        cFolderHandler.SaveFoldersToDisk(cFolderHandler.CurrentFolderList())
+        Dim folders = cFolderHandler.CurrentFolderList()
+        folders.removeAllShortcuts()
+        folders.removeAllExclusions()
+        folders.ForEach(Sub(f) f.FastShortcut = False)
+        cFolderHandler.SaveFoldersToDisk(folders)
     End Sub
 
     ''' <summary>Waits, keeping the windows' messages flowing, until the condition holds.</summary>
